@@ -30,15 +30,6 @@ Namespace ScrnSnap
 
 #Region "Strings"
 
-        Dim String_ImagePathInvalid As String
-        Dim String_RunningInBackground As String
-        Dim String_ReadmeNotFound As String
-        Dim String_ChangelogNotFound As String
-        Dim String_NoImagesInClip As String
-        Dim String_SelectOrCreateFolder As String
-        Dim String_FileNameIsEmpty As String
-        Dim String_AdminPrivileges As String
-
 #End Region
 
 #Region "INI Functions"
