@@ -1,0 +1,8 @@
+Public Class StartTests
+    <Fact>
+    Public Sub MainFormOpens()
+        Dim f = StartMain()
+        Assert.True(f.Visible)
+        TestHost.CloseMain()
+    End Sub
+End Class
