@@ -93,8 +93,10 @@ Public Class ModifierDefinitions
     End Sub
 
     Public Sub New(ByVal ALTKey As Boolean, ByVal SHIFTKey As Boolean, ByVal CTRLKey As Boolean, ByVal WINKey As Boolean)
-
-
+        Me.ALTKey = ALTKey
+        Me.SHIFTKey = SHIFTKey
+        Me.CTRLKey = CTRLKey
+        Me.WINKey = WINKey
     End Sub
 
 

@@ -61,14 +61,14 @@ TRYNEXTFILE1:
             If Frm_Main.MITEM_UseDly.Checked Then
                 ' CInt throws if the delay box holds non-numeric text.
                 Wait(CInt(Frm_TimeDelay.TB_DelayValue.Text))
-                ' For example "C:\Shots" & "\" & "Snap" & "7" & ".png" gives "C:\Shots\Snap7.png".
+                ' For example "C:\Shots", "Snap" and 7 give "C:\Shots\Snap7.png" on Windows.
                 ' Format "0" adds no padding, so 10 follows 9.
-                ActiveFileName = Frm_Main.TB_FilePath.Text & "\" & Frm_Main.TB_FileName.Text
+                ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
                 Frm_Main._MRU.AddItem(ActiveFileName)
             Else
-                ActiveFileName = Frm_Main.TB_FilePath.Text & "\" & Frm_Main.TB_FileName.Text
+                ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
                 Frm_Main._MRU.AddItem(ActiveFileName)
