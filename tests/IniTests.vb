@@ -5,19 +5,12 @@
 Public Class IniTests
     Implements IDisposable
 
-    ' INIRead/INIWrite use no state of the form, so a form made without its constructor (which
-    ' needs the form's resources and the other stand-ins) is enough; it is never disposed.
-    Private ReadOnly Main As ScrnSnap.Frm_Main = NewFormWithoutConstructor()
+    Private ReadOnly Main As New ScrnSnap.Frm_Main()
     Private ReadOnly Ini As String = Path.Combine(Path.GetTempPath(), "scrnsnap-ini-" & Guid.NewGuid().ToString("N") & ".ini")
-
-    Private Shared Function NewFormWithoutConstructor() As ScrnSnap.Frm_Main
-        Dim f = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(ScrnSnap.Frm_Main)), ScrnSnap.Frm_Main)
-        GC.SuppressFinalize(f)
-        Return f
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(Ini)
+        Main.Dispose()
     End Sub
 
     <Fact>

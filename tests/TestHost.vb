@@ -14,8 +14,9 @@ Public Module TestHost
     ''' Writes a Settings.ini of a later start (English, saves into ShotDir as PNG) unless the test
     ''' gives its own lines, then makes and shows the main window as the program's start does.
     ''' </summary>
-    Public Function StartMain(Optional ByVal ini As String = Nothing) As ScrnSnap.Frm_Main
+    Public Function StartMain(Optional ByVal ini As String = Nothing, Optional ByVal args As String() = Nothing) As ScrnSnap.Frm_Main
         CloseMain()
+        SetCommandLine(If(args, {}))
         Directory.CreateDirectory(ShotDir)
         If ini Is Nothing Then
             ini = "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
@@ -30,6 +31,15 @@ Public Module TestHost
         Pump()
         Return f
     End Function
+
+    ''' <summary>
+    ''' The program's command line as My.Application reads it (the test runner's own arguments
+    ''' otherwise), so that a test starts the program as a user would.
+    ''' </summary>
+    Public Sub SetCommandLine(ByVal args As String())
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            SetValue(My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)(args))
+    End Sub
 
     ''' <summary>Closes the main window (its closing saves the settings) and forgets it.</summary>
     Public Sub CloseMain()

@@ -106,6 +106,8 @@ Namespace ScrnSnap
                     ' The Integer default 0 is passed as the text "0" when the key is missing.
                     ' Non-numeric text in PosX or PosY throws during the conversion to Integer.
                     Dim WindowsLocationPoint As New Point(INIRead(Application.StartupPath & "/Settings.ini", "AppSLP", "PosX", 0), INIRead(Application.StartupPath & "/Settings.ini", "AppSLP", "PosY", 0))
+                    ' Mono centres a CenterScreen form after Load, which would undo the saved position.
+                    Me.StartPosition = FormStartPosition.Manual
                     Me.Location = WindowsLocationPoint
                 End If
 
