@@ -89,9 +89,22 @@ Public Module TestHost
         b.PerformClick()
     End Sub
 
-    ''' <summary>Text of a message box: every label's text.</summary>
+    ''' <summary>Text of a dialog: its title, its labels and, for Mono's message box, its message.</summary>
     Public Function DialogText(ByVal dialog As Form) As String
-        Return String.Join(" ", AllControls(dialog).Where(Function(c) TypeOf c Is Label).Select(Function(c) c.Text)) & dialog.Text
+        Dim message = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Return String.Join(" ", AllControls(dialog).OfType(Of Label)().Select(Function(c) c.Text)) & " " & dialog.Text &
+            If(message Is Nothing, "", " " & CStr(message.GetValue(dialog)))
     End Function
+
+    ''' <summary>Raises a control's event as Windows Forms does, through its protected On... method.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal onMethod As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(onMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>Types a full path into Mono's file dialog and accepts it.</summary>
+    Public Sub AcceptFileDialog(ByVal dialog As Form, ByVal fileName As String)
+        AllControls(dialog).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+        ClickButton(dialog, "Save", "Open", "OK")
+    End Sub
 
 End Module
