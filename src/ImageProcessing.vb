@@ -44,7 +44,7 @@ Public Class ImageProcessing
             If Math.Abs(CInt(centerColor.R) - nextcolor.R) < d Then
                 If Math.Abs(CInt(centerColor.B) - nextcolor.B) < d Then
                     If Math.Abs(CInt(centerColor.G) - nextcolor.G) < d Then
-                        If (Not nextcolor.Equals(Color.Violet)) Then
+                        If nextcolor.ToArgb() <> Color.Violet.ToArgb() Then
 
                             If Not pixelList.Contains(current) Then
                                 Dim x1, y1 As Integer

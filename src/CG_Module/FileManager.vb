@@ -20,7 +20,6 @@ Public Class FileManager
         FileToWrite = New StreamWriter(filepath, False)
 
         FileToWrite.WriteLine("***** device information *****")
-        FileToWrite.WriteLine("")
 
         FileToWrite.WriteLine("Material:" + mat)
         FileToWrite.WriteLine("Sonic Speed:" + SonicSpd.ToString)
@@ -36,7 +35,7 @@ Public Class FileManager
         ' Write Data to file
         For I = 0 To itr.GetLength(0) - 1
             For J = 0 To itr.GetLength(1) - 1
-                FileToWrite.WriteLine("number of th[" + I.ToString + "][" + J.ToString + "]=" + itr(I, J).ToString)
+                FileToWrite.WriteLine("number of th[=" + I.ToString + "," + J.ToString + "," + itr(I, J).ToString)
                 ' Each count is followed by exactly that many value lines; a count of zero writes
                 ' none.
                 For K = 0 To itr(I, J) - 1
@@ -77,7 +76,7 @@ Public Class FileManager
         ' Read Header
         Do
             line = FileToRead.ReadLine
-            tmp = line.Split("="c)
+            tmp = line.Split(":"c)
 
             If tmp(0) = "Material" Then
                 mat = tmp(1)
