@@ -52,6 +52,7 @@ Public Class LibraryTests
         Assert.Equal(4170.0, m.getSpeed("Zinc"))
         Assert.Equal(4430.5, m.getSpeed("brass"))
         Assert.Throws(Of Exception)(Function() m.getSpeed("Lead"))
+        Directory.Delete(dir, True)
     End Sub
 
     ' ---- 2. WaveFormAnalyzer ----
@@ -199,6 +200,7 @@ Public Class LibraryTests
         Assert.Equal(bm.Size, bm2.Size)
         Assert.Equal(Color.Red.ToArgb(), bm2.GetPixel(5, 5).ToArgb())
         bm2.Dispose()
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -215,6 +217,7 @@ Public Class LibraryTests
             Dim ex = Assert.Throws(Of Exception)(Sub() Call New FileManager().ImportFile(file, mat, spd, rate, delay, cmap, th, itr, bm))
             Assert.Equal("File Type Error", ex.Message)
         Next
+        Directory.Delete(dir, True)
     End Sub
 
     ' ---- 5. GridObj ----
