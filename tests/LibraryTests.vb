@@ -128,7 +128,9 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub OutputWindowDrawChartDrawsBarsAndLegendInEachColourMap()
-        ' Two columns, one row: a zero cell (one layer) and the maximum (50 layers).
+        ' Two columns, one row: a zero cell (one layer) and the maximum (50 layers). In the 576 by
+        ' 336 control column c's tile starts at (245 + 13c, 173); the top face of a 50-layer bar is
+        ' 49 px higher. The legend runs from value 0 at y 20 to 255 at y 275, x 521 to 531.
         Dim val = New Double(1, 0) {{0.0}, {0.0355}}
         Using ow As New OutputWindow()
             For cmap = 0 To 3
