@@ -56,6 +56,11 @@ Public Class LanguageTests
         f = TestHost.StartMain(File.ReadAllText(TestHost.IniPath))
         Assert.Equal("&Archivo", f.MNU_File.Text)
         Assert.Equal({"es"}, Checked(f))
+
+        ' Greek shows tab tooltips too: none of the Spanish ones may stay.
+        f.MITEM_Greek.PerformClick()
+        Assert.Equal({"Ρυθμίσεις πλήκτρων", "", "Μορφή εικόνας", "Διαδρομή αρχείου"},
+                     {f.TAB_KeySettings.ToolTipText, f.TAB_Region.ToolTipText, f.TAB_ImageFormat.ToolTipText, f.TAB_FilePath.ToolTipText})
     End Sub
 
     <Fact>

@@ -74,6 +74,7 @@ Partial Public Class Frm_Main
             SetUICulture()
             TAB_KeySettings.ToolTipText = "Ρυθμίσεις πλήκτρων"
             TAB_ImageFormat.ToolTipText = "Μορφή εικόνας"
+            TAB_FilePath.ToolTipText = "Διαδρομή αρχείου"
         End If
 
         INIWrite(App_Path() & "/Settings.ini", "Language", "English", MITEM_English.Checked)
