@@ -38,10 +38,15 @@ Public Class LanguageTests
         Return text
     End Function
 
+    ''' <summary>A later start's settings without a [Language] section: Automatic is on.</summary>
+    Private Shared ReadOnly BaseIni As String = "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "[Misc]" & vbLf & "FilePath=" & TestHost.ShotDir & vbLf
+
     <Fact>
     Public Sub ChosenLanguageSwitchesTheWindowAndComesBackAtNextStart()
-        Dim f = TestHost.StartMain()
+        Thread.CurrentThread.CurrentUICulture = New CultureInfo("en-US")
+        Dim f = TestHost.StartMain(BaseIni)
         Assert.Equal("&File", f.MNU_File.Text)
+        f.MITEM_Automatic.PerformClick()
         f.MITEM_Spanish.PerformClick()
         Assert.Equal({"&Archivo", "Imágenes recientes", "Región", "Nombre de archivo:"},
                      {f.MNU_File.Text, f.MITEM_RcntImgs.Text, f.TAB_Region.Text, f.LBL_FileName.Text})
@@ -49,39 +54,45 @@ Public Class LanguageTests
         f.MITEM_ClearClip.PerformClick()
         Assert.Equal("No hay ninguna imagen en el portapapeles.", MessageOf(f.MITEM_SaveClip))
         Dim ini = File.ReadAllText(TestHost.IniPath)
+        Assert.Contains("AutoDetect=False", ini)
         Assert.Contains("Spanish=True", ini)
         Assert.Contains("English=False", ini)
 
         TestHost.CloseMain()
         f = TestHost.StartMain(File.ReadAllText(TestHost.IniPath))
+        Assert.False(f.MITEM_Automatic.Checked)
         Assert.Equal("&Archivo", f.MNU_File.Text)
         Assert.Equal({"es"}, Checked(f))
-
-        ' Greek shows tab tooltips too: none of the Spanish ones may stay.
-        f.MITEM_Greek.PerformClick()
-        Assert.Equal({"Ρυθμίσεις πλήκτρων", "", "Μορφή εικόνας", "Διαδρομή αρχείου"},
-                     {f.TAB_KeySettings.ToolTipText, f.TAB_Region.ToolTipText, f.TAB_ImageFormat.ToolTipText, f.TAB_FilePath.ToolTipText})
     End Sub
 
     <Fact>
     Public Sub AutomaticFollowsTheUICultureAndFallsBackToEnglish()
-        Dim ini = "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "[Misc]" & vbLf & "FilePath=" & TestHost.ShotDir & vbLf
         Thread.CurrentThread.CurrentUICulture = New CultureInfo("ru-RU")
-        Dim f = TestHost.StartMain(ini)
+        Dim f = TestHost.StartMain(BaseIni)
         Assert.True(f.MITEM_Automatic.Checked)
         Assert.Equal("&Файл", f.MNU_File.Text)
         Assert.Equal({"ru"}, Checked(f))
 
         Thread.CurrentThread.CurrentUICulture = New CultureInfo("fr-FR")
-        f = TestHost.StartMain(ini)
+        f = TestHost.StartMain(BaseIni)
         Assert.Equal("&File", f.MNU_File.Text)
         Assert.Equal({"en"}, Checked(f))
     End Sub
 
+    ''' <summary>Spanish, Russian and Greek show tab tooltips of their own: none of another may stay.</summary>
+    <Fact>
+    Public Sub TabTooltipsAreAllReplaced()
+        Dim f = TestHost.StartMain()
+        f.MITEM_Spanish.PerformClick()
+        f.MITEM_Greek.PerformClick()
+        Assert.True(f.MyTabControl.ShowToolTips)
+        Assert.Equal({"Ρυθμίσεις πλήκτρων", "", "Μορφή εικόνας", "Διαδρομή αρχείου"},
+                     {f.TAB_KeySettings.ToolTipText, f.TAB_Region.ToolTipText, f.TAB_ImageFormat.ToolTipText, f.TAB_FilePath.ToolTipText})
+    End Sub
+
     <Fact>
     Public Sub DialogsAndRecentImagesFollowTheLanguage()
-        Dim f = TestHost.StartMain("[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "[Misc]" & vbLf & "FilePath=" & TestHost.ShotDir & vbLf &
-                                   "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=False" & vbLf & "Korean=True" & vbLf)
+        Dim f = TestHost.StartMain(BaseIni & "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=False" & vbLf & "Korean=True" & vbLf)
         Dim shot = Path.Combine(TestHost.ShotDir, "lang.png")
         File.WriteAllBytes(shot, {0})
         f._MRU.AddItem(shot)
