@@ -106,7 +106,7 @@ Public Class LanguageTests
                                  End Sub)
         f.MITEM_About.PerformClick()
         Assert.Equal("Σχετικά", texts(0))
-        Assert.Contains("Προγραμματιστής:", texts(1))
+        Assert.Contains("Ανάπτυξη:", texts(1))
     End Sub
 
     ''' <summary>
