@@ -97,6 +97,7 @@ Public Class LanguageTests
         File.WriteAllBytes(shot, {0})
         f._MRU.AddItem(shot)
         Assert.Equal("최근 이미지 지우기", f.MITEM_RcntImgs.MenuItems.Cast(Of MenuItem)().Last().Text)
+        File.Delete(shot)
 
         f.MITEM_Greek.PerformClick()
         Dim texts As String() = Nothing
