@@ -7,7 +7,7 @@ Public Class Frm_About
     Private Sub LLBL_Site_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LLBL_Site.LinkClicked
         ' Website linklabel
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Process.Start("http://EvvaRen.com")
+            Process.Start("xdg-open", "http://EvvaRen.com")
         End If
     End Sub
 

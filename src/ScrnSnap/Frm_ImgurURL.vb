@@ -87,7 +87,7 @@ Public Class Frm_ImgurURL
         Try
             ' Only a left click opens the link.
             If e.Button = MouseButtons.Left Then
-                Process.Start(LLBL_URL.Text) ' open in browser
+                Process.Start("xdg-open", """" & LLBL_URL.Text & """") ' open in browser
             End If
         Catch ex As Exception
         End Try
@@ -95,9 +95,8 @@ Public Class Frm_ImgurURL
     Private Sub LLBL_DeleteImage_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLBL_DeleteImage.LinkClicked
         Try
             If e.Button = MouseButtons.Left Then
-                ' If ImageToDelete was never set, Process.Start throws and the Catch silently
-                ' swallows it, so the click does nothing.
-                Process.Start(ImageToDelete) ' open in browser
+                ' If ImageToDelete was never set, xdg-open gets an empty argument and opens nothing.
+                Process.Start("xdg-open", """" & ImageToDelete & """") ' open in browser
             End If
         Catch ex As Exception
         End Try

@@ -185,7 +185,7 @@ Namespace ScrnSnap
                 If MITEM_LnchRcnt.Checked = True Then
                     Process.Start("mspaint.exe", """" + mruPath + """")
                 Else
-                    Process.Start(mruPath)
+                    Process.Start("xdg-open", """" + mruPath + """")
                 End If
 
             Catch ex As Exception

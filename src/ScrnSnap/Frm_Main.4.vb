@@ -170,7 +170,7 @@ Partial Public Class Frm_Main
         ' maps to the sibling Changelog folder; a path without "Bin" is searched unchanged.
         Dim ChangelogDir As String = Application.StartupPath.Replace("Bin", "Changelog")
         If System.IO.File.Exists(ChangelogDir & "\Changelog.txt") = True Then
-            System.Diagnostics.Process.Start(ChangelogDir & "\Changelog.txt")
+            System.Diagnostics.Process.Start("xdg-open", """" & ChangelogDir & "/Changelog.txt""")
         Else
             MsgBox(String_ChangelogNotFound, MsgBoxStyle.Exclamation)
         End If
@@ -180,7 +180,7 @@ Partial Public Class Frm_Main
         ' Same mapping as the changelog, with Bin replaced by Readme.
         Dim ReadmeDir As String = Application.StartupPath.Replace("Bin", "Readme")
         If System.IO.File.Exists(ReadmeDir & "\Readme.rtf") = True Then
-            System.Diagnostics.Process.Start(ReadmeDir & "\Readme.rtf")
+            System.Diagnostics.Process.Start("xdg-open", """" & ReadmeDir & "/Readme.rtf""")
         Else
             MsgBox(String_ReadmeNotFound, MsgBoxStyle.Exclamation)
         End If
