@@ -4,7 +4,7 @@ Namespace My
 
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
             If My.Application.CommandLineArgs.Count > 0 Then
-                If My.Computer.Network.IsAvailable Then
+                If Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().Any(Function(n) n.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback AndAlso n.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up) Then
                     ' Opacity 0 keeps the window invisible while the app still runs. The main form
                     ' is this same default instance, so the setting carries over to it.
                     My.Forms.Frm_Main.Opacity = 0

@@ -162,7 +162,7 @@ Namespace ScrnSnap
                 'Imgur Settings
                 MITEM_DirectLink.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "DirectLink", True)
                 MITEM_ShareLink.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "ShareLink", False)
-                MITEM_BBCode.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "BBCode", True)
+                MITEM_BBCode.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "BBCode", False)
                 MITEM_Markdown.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "Markdown", False)
 
                 'Delay settings

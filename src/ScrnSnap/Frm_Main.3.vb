@@ -170,7 +170,7 @@ Partial Public Class Frm_Main
             MITEM_UpldNow.PerformClick()
         End If
         If Me.Opacity = 0 Then
-            Me.Visible = False
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
         ElseIf Me.Opacity = 100 Then
             Me.Visible = True
         End If
