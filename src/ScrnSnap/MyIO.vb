@@ -79,7 +79,7 @@ TRYNEXTFILE1:
             Try
                 If Frm_Main.MITEM_PlySnd.Checked Then My.Computer.Audio.Play(My.Resources.Shutter, AudioPlayMode.Background)
 
-                If Frm_Main.MITEM_ViewPath.Checked Then Frm_Main.SB_PathPanel.Text = ActiveFileName
+                Frm_Main.SB_PathPanel.Text = ActiveFileName
                 If Frm_Main.MITEM_CpyPath.Checked Then My.Computer.Clipboard.SetText(Frm_Main.SB_PathPanel.Text)
             Catch ex As Exception
             End Try
