@@ -3,18 +3,20 @@ Imports System.Reflection
 ''' <summary>
 ''' Gives the test process what stubs/start gives the program: the Imgur stand-in (stubs/imgur) as
 ''' http_proxy, stubs/bin (mspaint.exe, xdg-open) first on PATH, their log, and an empty command
-''' line (the runner's own arguments would make the program take them for a picture to upload).
+''' line.
 ''' </summary>
 Public Module HostStandIns
 
     Public ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDir, "..", "..", ".."))
+    ''' <summary>A folder of these tests' own (ShotDir is shared with other test runs).</summary>
+    Public ReadOnly MyDir As String = Path.Combine(Path.GetTempPath(), "scrnsnap-upload-tests")
     Public ReadOnly OpenLog As String = Path.Combine(Path.GetTempPath(), "scrnsnap-tests-opened.log")
     Public ReadOnly UploadLog As String = Path.Combine(AppDir, "Imgur Uploads.txt")
     Private Imgur As Process
     Public ImgurBase As String
 
     Public Sub UseStandIns()
-        SetCommandLine()
+        Directory.CreateDirectory(MyDir)
         If Imgur IsNot Nothing Then Return
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs", "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Environment.SetEnvironmentVariable("HOST_OPEN_LOG", OpenLog)
@@ -26,12 +28,6 @@ Public Module HostStandIns
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Imgur.Kill()
         Environment.SetEnvironmentVariable("http_proxy", ImgurBase)
         Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
-    End Sub
-
-    ''' <summary>Sets what My.Application.CommandLineArgs gives the program.</summary>
-    Public Sub SetCommandLine(ParamArray args As String())
-        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).
-            SetValue(My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)(args))
     End Sub
 
     ''' <summary>The lines the mspaint.exe and xdg-open stand-ins logged since the last call.</summary>
@@ -70,6 +66,12 @@ Public Module HostStandIns
         timer.Start()
     End Sub
 
+    ''' <summary>The text of a message box (Mono's draws it: no label holds it).</summary>
+    Public Function MessageText(ByVal box As Form) As String
+        Dim field = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(field Is Nothing, DialogText(box), CStr(field.GetValue(box)))
+    End Function
+
     ''' <summary>Clicks a link label as a left mouse click does.</summary>
     Public Sub ClickLink(ByVal label As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).
@@ -84,7 +86,7 @@ Public Module HostStandIns
     ''' <summary>StartMain's Settings.ini with more lines.</summary>
     Public Function Ini(ByVal more As String) As String
         Return "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
-               "[Misc]" & vbLf & "FilePath=" & ShotDir & vbLf & "FileName=Snap" & vbLf &
+               "[Misc]" & vbLf & "FilePath=" & MyDir & vbLf & "FileName=Snap" & vbLf &
                "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
                "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
                "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf & more.Replace("|", vbLf) & vbLf
@@ -92,8 +94,8 @@ Public Module HostStandIns
 
     ''' <summary>A small picture to upload.</summary>
     Public Function Picture(ByVal name As String) As String
-        Directory.CreateDirectory(ShotDir)
-        Dim p = Path.Combine(ShotDir, name)
+        Directory.CreateDirectory(MyDir)
+        Dim p = Path.Combine(MyDir, name)
         Using b As New Bitmap(12, 8)
             b.SetPixel(3, 2, Color.Red)
             b.Save(p, Imaging.ImageFormat.Png)
@@ -164,24 +166,29 @@ Public Class UploadTests
     End Sub
 
     ''' <summary>
-    ''' A capture with Launch in Paint and auto-upload on: Paint gets the file, the upload runs and
-    ''' the link shows as Markdown, which is not a link to click.
+    ''' A capture (File > Working Area, saved through its dialog) with Launch in Paint and auto-upload
+    ''' on: Paint gets the file, the upload runs, and the link shows as Markdown, not a link to click.
     ''' </summary>
     <Fact>
     Public Sub CaptureLaunchesPaintAndAutoUploadsAsMarkdown()
-        Dim f = StartMain(Ini("[MainSettings]|LaunchPaint=True|ImgurAutoUpload=True|AutoSave=True|[ImgurUpload]|DirectLink=False|Markdown=True"))
-        Assert.True(f.MITEM_AutoUpld.Checked, File.ReadAllText(IniPath))
+        Dim f = StartMain(Ini("[MainSettings]|LaunchPaint=True|ImgurAutoUpload=True|[ImgurUpload]|DirectLink=False|Markdown=True"))
+        Dim shot = Path.Combine(MyDir, "working area.png")
+        File.Delete(shot)
+        WhenDialogOpens(Sub(d)
+                            AllControls(d).OfType(Of ComboBox)().First(Function(c) c.Text = "MyImage").Text = shot
+                            ClickButton(d, "Save")
+                        End Sub)
         Dim shown As String = Nothing, linkEnabled As Boolean = True
         WhenShown(Of ScrnSnap.Frm_ImgurURL)(Sub(d)
-                            shown = d.LLBL_URL.Text
-                            linkEnabled = d.LLBL_URL.Enabled
-                            ClickButton(d, "Close")
-                        End Sub)
-        f.MITEM_Capture.PerformClick()
+                                                shown = d.LLBL_URL.Text
+                                                linkEnabled = d.LLBL_URL.Enabled
+                                                ClickButton(d, "Close")
+                                            End Sub)
+        f.MITEM_WorkingArea.PerformClick()
         PumpUntil(Function() shown IsNot Nothing)
 
-        Dim shot = f.SB_PathPanel.Text
-        Assert.True(File.Exists(shot), shot)
+        Assert.True(File.Exists(shot))
+        Assert.Equal(shot, f.SB_PathPanel.Text)
         Assert.Equal(New String() {"mspaint.exe " & shot}, Launched(1))
         Dim logged = File.ReadAllLines(UploadLog).Single().Split("|"c)
         Assert.Equal("[Imgur](" & logged(1) & ")", shown)
