@@ -17,6 +17,7 @@ Public Class HostJobsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        CloseDialogs()
         CloseMain()
         Threading.Thread.CurrentPrincipal = New GenericPrincipal(New GenericIdentity(""), {})
         If Ftp IsNot Nothing AndAlso Not Ftp.HasExited Then Ftp.Kill()
@@ -113,8 +114,9 @@ Public Class HostJobsTests
         Assert.NotEqual(0, thanks)
 
         f.MITEM_Changelog.PerformClick()
+        Assert.Equal(New String() {"xdg-open " & AppDir & "/Changelog.txt"}, Launched(1))
         f.MITEM_Readme.PerformClick()
-        Assert.Equal(New String() {"xdg-open " & AppDir & "/Changelog.txt", "xdg-open " & AppDir & "/Readme.rtf"}, Launched(2))
+        Assert.Equal(New String() {"xdg-open " & AppDir & "/Readme.rtf"}, Launched(1))
     End Sub
 
     ''' <summary>Without Changelog.txt or Readme.rtf beside the program, Help says so.</summary>

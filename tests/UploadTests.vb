@@ -30,6 +30,17 @@ Public Module HostStandIns
         Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
     End Sub
 
+    ''' <summary>Disposes the dialogs these tests open, so that none is left to the finalizer.</summary>
+    Public Sub CloseDialogs()
+        With My.MyProject.Forms
+            .Frm_About = Nothing
+            .Frm_Thanks = Nothing
+            .Frm_UploadFTP = Nothing
+            .Frm_RecentUploads = Nothing
+            .Frm_ImgurURL = Nothing
+        End With
+    End Sub
+
     ''' <summary>The lines the mspaint.exe and xdg-open stand-ins logged since the last call.</summary>
     Public Function Launched(ByVal expected As Integer) As String()
         Dim sw = Stopwatch.StartNew()
@@ -115,6 +126,7 @@ Public Class UploadTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        CloseDialogs()
         CloseMain()
     End Sub
 
@@ -137,8 +149,9 @@ Public Class UploadTests
                             Assert.True(u.LLBL_URL.Enabled)
                             u.BTN_CopyURL.PerformClick()
                             ClickLink(u.LLBL_URL)
+                            opened = Launched(1)
                             ClickLink(u.LLBL_DeleteImage)
-                            opened = Launched(2)
+                            opened = opened.Concat(Launched(1)).ToArray()
                             ClickButton(u, "Close")
                         End Sub)
         f.MITEM_UpldNow.PerformClick()
