@@ -20,7 +20,8 @@ Public Class HostJobsTests
         CloseDialogs()
         CloseMain()
         Threading.Thread.CurrentPrincipal = New GenericPrincipal(New GenericIdentity(""), {})
-        If Ftp IsNot Nothing AndAlso Not Ftp.HasExited Then Ftp.Kill()
+        ' timeout passes the TERM on to the server.
+        If Ftp IsNot Nothing AndAlso Not Ftp.HasExited Then Process.Start("kill", CStr(Ftp.Id)).WaitForExit()
     End Sub
 
     Private Function IniValue(ByVal section As String, ByVal key As String) As String

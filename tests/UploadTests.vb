@@ -17,15 +17,17 @@ Public Module HostStandIns
 
     Public Sub UseStandIns()
         Directory.CreateDirectory(MyDir)
-        If Imgur IsNot Nothing Then Return
-        Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs", "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Environment.SetEnvironmentVariable("HOST_OPEN_LOG", OpenLog)
-        Dim si As New ProcessStartInfo("mono", """" & Path.Combine(Root, "stubs", "imgur", "bin", "Debug", "Imgur.exe") & """ 0 """ & Path.Combine(Path.GetTempPath(), "imgur-standin-tests") & """ 300")
+        If Imgur IsNot Nothing AndAlso Not Imgur.HasExited Then Return
+        If Imgur Is Nothing Then
+            Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs", "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
+            Environment.SetEnvironmentVariable("HOST_OPEN_LOG", OpenLog)
+        End If
+        Dim si As New ProcessStartInfo("mono", """" & Path.Combine(Root, "stubs", "imgur", "bin", "Debug", "Imgur.exe") & """ 0 """ & Path.Combine(Path.GetTempPath(), "imgur-standin-tests") & """ 600 stdin")
         si.UseShellExecute = False
+        si.RedirectStandardInput = True
         si.RedirectStandardOutput = True
         Imgur = Process.Start(si)
         ImgurBase = Imgur.StandardOutput.ReadLine()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Imgur.Kill()
         Environment.SetEnvironmentVariable("http_proxy", ImgurBase)
         Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
     End Sub

@@ -10,9 +10,10 @@
 ''' these links itself: GET /ID.EXT gives the picture, GET /ID its page, and GET /delete/HASH
 ''' removes the picture.
 '''
-''' Usage: mono Imgur.exe [port [folder [idle seconds]]]. Port 0 (the default) takes a free port.
-''' The first line written is the base address, "http://127.0.0.1:PORT/". The stand-in stops itself
-''' after the given idle time without a request (default 1800 s).
+''' Usage: mono Imgur.exe [port [folder [idle seconds [stdin]]]]. Port 0 (the default) takes a free
+''' port. The first line written is the base address, "http://127.0.0.1:PORT/". The stand-in stops
+''' itself after the given idle time without a request (default 1800 s), and with "stdin" also when
+''' its standard input closes (when the process that started it through a pipe ends).
 ''' </summary>
 Module ImgurStandIn
 
@@ -26,6 +27,14 @@ Module ImgurStandIn
         Folder = If(args.Length > 1, args(1), Path.Combine(Path.GetTempPath(), "imgur-standin"))
         Dim idle As Integer = If(args.Length > 2, CInt(args(2)), 1800)
         Directory.CreateDirectory(Folder)
+        If args.Length > 3 AndAlso args(3) = "stdin" Then
+            Dim watch As New Threading.Thread(Sub()
+                                                  Console.In.ReadToEnd()
+                                                  Environment.Exit(0)
+                                              End Sub)
+            watch.IsBackground = True
+            watch.Start()
+        End If
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         BaseUrl = "http://127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port & "/"
