@@ -2,8 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Gives the test process what stubs/start gives the program: the Imgur stand-in (stubs/imgur) as
-''' http_proxy, stubs/bin (mspaint.exe, xdg-open) first on PATH, their log, and an empty command
-''' line.
+''' http_proxy, stubs/bin (mspaint.exe, xdg-open) first on PATH, and their log.
 ''' </summary>
 Public Module HostStandIns
 
@@ -162,7 +161,7 @@ Public Class UploadTests
         Assert.Matches("^" & ImgurBase & "[A-Za-z0-9]+$", shown)
         Assert.Equal(shown, Clipboard.GetText())
         Assert.Equal(New String() {"xdg-open " & shown, "xdg-open " & deleteLink}, opened)
-        ' The share page shows the uploaded picture, which is the file's.
+        ' The direct link gives the uploaded picture, which is the file's.
         Dim direct = File.ReadAllLines(UploadLog).Single().Split("|"c)(1)
         Assert.Equal(shown & ".png", direct)
         Using uploaded = New Bitmap(New Net.WebClient().OpenRead(direct)), original = New Bitmap(pic)
