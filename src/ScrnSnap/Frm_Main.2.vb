@@ -164,7 +164,7 @@ Namespace ScrnSnap
                 'Imgur Settings
                 MITEM_DirectLink.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "DirectLink", True)
                 MITEM_ShareLink.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "ShareLink", False)
-                MITEM_BBCode.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "BBCode", True)
+                MITEM_BBCode.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "BBCode", False)
                 MITEM_Markdown.Checked = INIRead(Application.StartupPath & "/Settings.ini", "ImgurUpload", "Markdown", False)
 
                 'Delay settings
@@ -187,7 +187,7 @@ Namespace ScrnSnap
                 If MITEM_LnchRcnt.Checked = True Then
                     Process.Start("mspaint.exe", """" + mruPath + """")
                 Else
-                    Process.Start(mruPath)
+                    Process.Start("xdg-open", """" + mruPath + """")
                 End If
 
             Catch ex As Exception
