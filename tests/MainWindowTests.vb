@@ -62,7 +62,8 @@ Public Class MainWindowTests
         Main._MRU.AddItem(b)
         Main._MRU.AddItem(a)
         Assert.Equal({a, b}, menu.MenuItems.Cast(Of MenuItem)().Take(2).Select(Function(m) CStr(m.Tag)))
-        Assert.Equal("Clear Recent Images", menu.MenuItems(3).Text)
+        Dim clearItem = menu.MenuItems(menu.MenuItems.Count - 1)
+        Assert.Equal("Clear Recent Images", clearItem.Text)
 
         Main._MRU.Save()
         Dim other As New MenuItem()
@@ -71,7 +72,7 @@ Public Class MainWindowTests
         Assert.Equal({a, b}, other.MenuItems.Cast(Of MenuItem)().Take(2).Select(Function(m) CStr(m.Tag)))
 
         TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "Yes"))
-        menu.MenuItems(3).PerformClick()
+        clearItem.PerformClick()
         Assert.Equal(0, menu.MenuItems.Count)
         Assert.False(menu.Enabled)
     End Sub

@@ -21,7 +21,7 @@ Public Module TestHost
         If ini Is Nothing Then
             ini = "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
                   "[Misc]" & vbLf & "FilePath=" & ShotDir & vbLf & "FileName=Snap" & vbLf &
-                  "[Filters]" & vbLf & "ImgFrmt=PNG Image (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
+                  "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
                   "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
                   "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf
         End If
