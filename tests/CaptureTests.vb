@@ -1,0 +1,207 @@
+Imports System.Drawing.Imaging
+Imports System.Reflection
+
+''' <summary>
+''' Screen, window and region capture through the program's menus, on the user32 and gdi32
+''' stand-ins (stubs/native). Each job captures forms of a known colour at a known place.
+''' </summary>
+Public Class CaptureTests
+    Implements IDisposable
+
+    Private ReadOnly Shown As New List(Of Form)
+    Friend ReadOnly Folder As String = Path.Combine(ShotDir, Guid.NewGuid().ToString("N"))
+
+    ''' <summary>Starts the main window as a user does: no command line, saving into Folder.</summary>
+    Friend Shared Function Start(ByVal folder As String, ByVal settings As String) As ScrnSnap.Frm_Main
+        Dim app = GetType(ScrnSnap.Frm_Main).Assembly.GetType("My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
+        Dim t = app.GetType()
+        Do While t IsNot Nothing
+            For Each fi In t.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(ObjectModel.ReadOnlyCollection(Of String)))
+                fi.SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(New String() {}))
+            Next
+            t = t.BaseType
+        Loop
+        Return StartMain("[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
+                         "[Misc]" & vbLf & "FilePath=" & folder & vbLf & "FileName=Snap" & vbLf &
+                         "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
+                         "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
+                         "[MainSettings]" & vbLf & "CaptureSound=False" & vbLf & settings & vbLf &
+                         "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf)
+    End Function
+
+    ''' <summary>Shows a borderless form of one colour at the given screen rectangle.</summary>
+    Friend Function Paint(ByVal c As Color, ByVal r As Rectangle) As Form
+        Dim f As New Form With {.FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .BackColor = c, .Bounds = r, .ShowInTaskbar = False}
+        f.Show()
+        f.Bounds = r
+        Shown.Add(f)
+        Pump(300)
+        Return f
+    End Function
+
+    ''' <summary>Runs xdotool, then lets the program handle what it did.</summary>
+    Friend Shared Sub Xdo(ByVal args As String, Optional ByVal ms As Integer = 200)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
+            Do Until p.WaitForExit(10)
+                Application.DoEvents()
+            Loop
+        End Using
+        Pump(ms)
+    End Sub
+
+    ''' <summary>The saved picture, read without keeping the file open.</summary>
+    Friend Shared Function Picture(ByVal file As String) As Bitmap
+        Assert.True(IO.File.Exists(file), file & " missing")
+        Using s As New MemoryStream(IO.File.ReadAllBytes(file))
+            Return New Bitmap(s)
+        End Using
+    End Function
+
+    Friend Shared Sub AssertColour(ByVal c As Color, ByVal bmp As Bitmap, ParamArray points As Point())
+        For Each p In points
+            Assert.Equal(c.ToArgb(), bmp.GetPixel(p.X, p.Y).ToArgb())
+        Next
+    End Sub
+
+    ''' <summary>Answers Mono's save dialog with a name and a file type (1-based, as FilterIndex).</summary>
+    Friend Shared Sub SaveAs(ByVal name As String, Optional ByVal type As Integer = 1)
+        WhenDialogOpens(Sub(d)
+                            Dim boxes = AllControls(d).OfType(Of ComboBox)().ToList()
+                            boxes.First(Function(b) b.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                            boxes.Last(Function(b) b.Items.Count = 7).SelectedIndex = type - 1
+                            ClickButton(d, "Save")
+                        End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Shown
+            f.Dispose()
+        Next
+        CloseMain()
+    End Sub
+
+    <Fact>
+    Public Sub CaptureFullScreenActiveWindowAndCustomRegionIntoNumberedFiles()
+        Dim main = Start(Folder, "AutoSave=True" & vbLf & "CopyImagePath=True" & vbLf & "StatusPath=True")
+        Dim red = Paint(Color.Red, New Rectangle(700, 300, 200, 150))
+
+        main.MITEM_Capture.PerformClick()
+        Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
+        Assert.Equal(New Size(1280, 1024), shot.Size)
+        AssertColour(Color.Red, shot, New Point(700, 300), New Point(899, 449))
+        Assert.NotEqual(Color.Red.ToArgb(), shot.GetPixel(699, 300).ToArgb())
+        Assert.Equal(Path.Combine(Folder, "Snap1.png"), Clipboard.GetText())
+
+        ' an existing file is skipped; the tray item captures the focused window
+        IO.File.WriteAllText(Path.Combine(Folder, "Snap2.png"), "")
+        main.RB_ActiveWindow.Checked = True
+        Xdo("windowfocus " & red.Handle.ToString())
+        main.CMNU_CaptureScrn.PerformClick()
+        shot = Picture(Path.Combine(Folder, "Snap3.png"))
+        Assert.Equal(New Size(200, 150), shot.Size)
+        AssertColour(Color.Red, shot, New Point(0, 0), New Point(199, 149))
+        main.Visible = True
+
+        ' custom: drag on the overlay
+        main.RB_CustomCapture.Checked = True
+        main.MITEM_Capture.PerformClick()
+        Pump(300)
+        Xdo("mousemove 720 320")
+        Xdo("mousedown 1")
+        Xdo("mousemove 750 340")
+        Xdo("mousemove 760 350")
+        Xdo("mouseup 1", 1200)
+        shot = Picture(Path.Combine(Folder, "Snap4.png"))
+        Assert.Equal(New Size(40, 30), shot.Size)
+        AssertColour(Color.Red, shot, New Point(0, 0), New Point(39, 29))
+    End Sub
+
+    <Fact>
+    Public Sub CaptureWithoutAutoSaveAsksWhereAndCopiesThePath()
+        Dim main = Start(Folder, "AutoSave=False" & vbLf & "CopyImagePath=True")
+        Paint(Color.Lime, New Rectangle(500, 500, 100, 100))
+        Directory.CreateDirectory(Folder)
+        Dim file = Path.Combine(Folder, "asked.png")
+        SaveAs(file)
+        main.MITEM_Capture.PerformClick()
+        AssertColour(Color.Lime, Picture(file), New Point(550, 550))
+        Assert.Equal(file, main.SB_PathPanel.Text)
+        Assert.Equal(file, Clipboard.GetText())
+    End Sub
+
+    <Fact>
+    Public Sub CaptureWithoutFolderWarnsAndShowsTheFolderTab()
+        Dim main = Start("", "AutoSave=True")
+        Dim text As String = Nothing
+        WhenDialogOpens(Sub(d)
+                            text = DialogText(d)
+                            ClickButton(d, "OK")
+                        End Sub)
+        main.MITEM_Capture.PerformClick()
+        Assert.NotNull(text)
+        Assert.Equal(3, main.MyTabControl.SelectedIndex)
+    End Sub
+
+    <Fact>
+    Public Sub WorkingAreaIsSavedInTheFormatPicked()
+        Dim main = Start(Folder, "")
+        Paint(Color.Blue, New Rectangle(600, 600, 100, 100))
+        Directory.CreateDirectory(Folder)
+        SaveAs(Path.Combine(Folder, "area"), 3)
+        main.MITEM_WorkingArea.PerformClick()
+        Dim shot = Picture(Path.Combine(Folder, "area.bmp"))
+        Assert.Equal(ImageFormat.Bmp.Guid, shot.RawFormat.Guid)
+        AssertColour(Color.Blue, shot, New Point(650, 650))
+    End Sub
+
+    <Fact>
+    Public Sub ObjectCaptureSavesTheWindowReleasedOn()
+        Dim main = Start(Folder, "AutoSave=True")
+        Dim green = Paint(Color.Green, New Rectangle(800, 200, 120, 90))
+        Dim hidden As Boolean
+        WhenDialogOpens(Sub(d)
+                            Dim c = AllControls(d)
+                            CType(c.First(Function(x) x.Name = "CB_TransHighlight"), CheckBox).Checked = True
+                            CType(c.First(Function(x) x.Name = "CB_Hide"), CheckBox).Checked = True
+                            hidden = Not main.Visible
+                            Dim finder = c.First(Function(x) x.Name = "PB_Finder")
+                            Dim p = finder.PointToScreen(New Point(finder.Width \ 2, finder.Height \ 2))
+                            Xdo("mousemove " & p.X & " " & p.Y)
+                            Xdo("mousedown 1")
+                            Xdo("mousemove 850 240")
+                            Xdo("mousemove 860 250")
+                            Xdo("mouseup 1", 500)
+                            ClickButton(d, "OK")
+                        End Sub)
+        main.MITEM_ObjCap.PerformClick()
+        Assert.True(hidden)
+        Assert.True(main.Visible)
+        Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
+        Assert.Equal(green.ClientSize, shot.Size)
+        AssertColour(Color.Green, shot, New Point(0, 0), New Point(119, 89))
+        Assert.Equal("True", main.INIRead(IniPath, "ObjCap", "TransHighlight"))
+    End Sub
+
+    <Fact>
+    Public Sub FixedRegionSavesTheAreaUnderTheFrame()
+        ' Opacity needs a compositing manager on X; the overlay sets it to 0 before capturing.
+        Using xcompmgr = Process.Start(New ProcessStartInfo("xcompmgr") With {.UseShellExecute = False})
+            Try
+                Pump(500)
+                Dim main = Start(Folder, "AutoSave=True")
+                Paint(Color.Blue, New Rectangle(300, 250, 680, 520))
+                main.MITEM_FixedRegn.PerformClick()
+                Pump(500)
+                Dim overlay = Application.OpenForms.OfType(Of ScrnSnap.Frm_FixedRegion)().Single()
+                Dim frame = overlay.FixedRegionCap1.Bounds
+                AllControls(overlay).OfType(Of Button)().Single().PerformClick()
+                Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
+                Assert.Equal(frame.Size, shot.Size)
+                AssertColour(Color.Blue, shot, New Point(0, 0), New Point(frame.Width \ 2, frame.Height \ 2), New Point(frame.Width - 1, frame.Height - 1))
+            Finally
+                xcompmgr.Kill()
+            End Try
+        End Using
+    End Sub
+
+End Class
