@@ -1,5 +1,4 @@
 Imports System.Drawing.Imaging
-Imports System.Reflection
 
 ''' <summary>
 ''' Screen, window and region capture through the program's menus, on the user32 and gdi32
@@ -11,16 +10,8 @@ Public Class CaptureTests
     Private ReadOnly Shown As New List(Of Form)
     Friend ReadOnly Folder As String = Path.Combine(ShotDir, Guid.NewGuid().ToString("N"))
 
-    ''' <summary>Starts the main window as a user does: no command line, saving into Folder.</summary>
+    ''' <summary>Starts the main window saving PNG files into the folder, with the given [MainSettings].</summary>
     Friend Shared Function Start(ByVal folder As String, ByVal settings As String) As ScrnSnap.Frm_Main
-        Dim app = GetType(ScrnSnap.Frm_Main).Assembly.GetType("My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
-        Dim t = app.GetType()
-        Do While t IsNot Nothing
-            For Each fi In t.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(ObjectModel.ReadOnlyCollection(Of String)))
-                fi.SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(New String() {}))
-            Next
-            t = t.BaseType
-        Loop
         Return StartMain("[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
                          "[Misc]" & vbLf & "FilePath=" & folder & vbLf & "FileName=Snap" & vbLf &
                          "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
