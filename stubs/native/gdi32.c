@@ -107,7 +107,7 @@ static uint32_t *read_screen(int sx, int sy, int w, int h)
     for (int i = -1; i < (int)n; i++) {
         Window win = i < 0 ? root : kids[i];
         XWindowAttributes a = ra;
-        int before = x11_errors;
+        int before = x11_errors(dpy);
         if (i >= 0) {
             if (!XGetWindowAttributes(dpy, win, &a) || x11_failed(dpy, before)) continue;
             if (a.map_state != IsViewable || a.class != InputOutput || a.depth != ra.depth) continue;
@@ -141,7 +141,7 @@ int BitBlt(void *dst, int dx, int dy, int w, int h, void *src, int sx, int sy, u
     if (!win || w <= 0 || h <= 0) return 0;
     if (!dpy && !(dpy = x11_open())) return 0;
     Window child;
-    int wx = 0, wy = 0, before = x11_errors;
+    int wx = 0, wy = 0, before = x11_errors(dpy);
     XTranslateCoordinates(dpy, win, DefaultRootWindow(dpy), 0, 0, &wx, &wy, &child);
     if (x11_failed(dpy, before)) return 0;
     uint32_t *argb = read_screen(wx + sx, wy + sy, w, h);

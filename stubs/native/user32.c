@@ -85,7 +85,7 @@ void *GetForegroundWindow(void)
         XFree(data);
     }
     if (w) return (void *)w;
-    int revert, before = x11_errors;
+    int revert, before = x11_errors(d);
     XGetInputFocus(d, &w, &revert);
     if (w == PointerRoot) {
         /* focus follows the pointer: the top-level window under it is the active one */
@@ -106,7 +106,7 @@ static int window_rect(Window w, RECT *rect, int screen)
     if (!d) return 0;
     XWindowAttributes a;
     Window child;
-    int x = 0, y = 0, before = x11_errors;
+    int x = 0, y = 0, before = x11_errors(d);
     if (!XGetWindowAttributes(d, w, &a) || x11_failed(d, before)) return 0;
     if (screen && !XTranslateCoordinates(d, w, a.root, 0, 0, &x, &y, &child)) return 0;
     rect->left = x;
@@ -143,7 +143,7 @@ void *GetWindowDC(void *hwnd)
     Window w = hwnd ? (Window)hwnd : DefaultRootWindow(d);
     GpGraphics *g = NULL;
     XWindowAttributes a;
-    int before = x11_errors;
+    int before = x11_errors(d);
     if (!XGetWindowAttributes(d, w, &a) || x11_failed(d, before)) return NULL;
     if (GdipCreateFromXDrawable_linux(w, d, &g) != 0 || !g) return NULL;
     Dc *dc = malloc(sizeof *dc);
@@ -198,7 +198,7 @@ static int repaint(void *hwnd, int children)
 {
     Display *d = display();
     if (!d || !hwnd) return 0;
-    int before = x11_errors;
+    int before = x11_errors(d);
     clear_window(d, (Window)hwnd, children);
     return !x11_failed(d, before);
 }
@@ -227,7 +227,7 @@ static void *capture_loop(void *arg)
     XQueryPointer(d, root, &r, &child, &last_x, &last_y, &x, &y, &last_mask);
     while (capture_gen == gen) {
         XQueryPointer(d, root, &r, &child, &rx, &ry, &x, &y, &mask);
-        int cx = 0, cy = 0, before = x11_errors;
+        int cx = 0, cy = 0, before = x11_errors(d);
         XTranslateCoordinates(d, root, hwnd, rx, ry, &cx, &cy, &child);
         if (x11_failed(d, before)) break;   /* the window is gone */
         long lparam = (cx & 0xFFFF) | ((long)(cy & 0xFFFF) << 16);
@@ -353,7 +353,7 @@ int RegisterHotKey(void *hwnd, int id, unsigned int mods, unsigned int vk)
     for (h = hotkeys; h; h = h->next)
         if (h->code == code && h->xmods == xmods) break;   /* taken in this process */
     if (code && !h) {
-        int before = x11_errors;
+        int before = x11_errors(hk_dpy);
         grab(hk_dpy, code, xmods, 1);
         if (x11_failed(hk_dpy, before)) {                  /* BadAccess: another client has it */
             grab(hk_dpy, code, xmods, 0);

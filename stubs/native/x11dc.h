@@ -31,21 +31,28 @@ int GdipSetCompositingMode(GpGraphics *graphics, int mode);
 /* Exported by libuser32.so: the window a DC from GetWindowDC paints on; 0 when hdc is none. */
 Window X11DC_WindowOf(void *hdc);
 
-/* Errors on `mine` are counted in x11_errors (last code in x11_error_code); others go to the
-   handler that was there before (Mono's). */
+/* Errors on our own connections are counted per connection; others go to the handler that was
+   there before (Mono's). */
 static Display *x11_mine[4];
-static volatile int x11_errors, x11_error_code;
+static volatile int x11_errs[4];
 static XErrorHandler x11_prev_handler;
 
 static int x11_on_error(Display *d, XErrorEvent *e)
 {
     for (int i = 0; i < 4; i++)
         if (x11_mine[i] == d) {
-            x11_errors++;
-            x11_error_code = e->error_code;
+            x11_errs[i]++;
             return 0;
         }
     return x11_prev_handler ? x11_prev_handler(d, e) : 0;
+}
+
+/* The count of errors on d so far, for x11_failed. */
+static inline int x11_errors(Display *d)
+{
+    for (int i = 0; i < 4; i++)
+        if (x11_mine[i] == d) return x11_errs[i];
+    return 0;
 }
 
 /* Opens a connection of our own (DISPLAY) and registers it with the error handler. */
@@ -57,7 +64,7 @@ static Display *x11_open(void)
     if (!d)
         return NULL;
     for (int i = 0; i < 4; i++)
-        if (!x11_mine[i]) { x11_mine[i] = d; break; }
+        if (!x11_mine[i]) { x11_mine[i] = d; x11_errs[i] = 0; break; }
     if (!handler_set) {
         handler_set = 1;
         x11_prev_handler = XSetErrorHandler(x11_on_error);
@@ -73,10 +80,10 @@ static inline void x11_close(Display *d)
 }
 
 /* Makes the pending requests and reports whether any failed since the count was `before`. */
-static int x11_failed(Display *d, int before)
+static inline int x11_failed(Display *d, int before)
 {
     XSync(d, False);
-    return x11_errors != before;
+    return x11_errors(d) != before;
 }
 
 #endif
