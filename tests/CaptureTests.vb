@@ -12,12 +12,7 @@ Public Class CaptureTests
 
     ''' <summary>Starts the main window saving PNG files into the folder, with the given [MainSettings].</summary>
     Friend Shared Function Start(ByVal folder As String, ByVal settings As String) As ScrnSnap.Frm_Main
-        Return StartMain("[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
-                         "[Misc]" & vbLf & "FilePath=" & folder & vbLf & "FileName=Snap" & vbLf &
-                         "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
-                         "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
-                         "[MainSettings]" & vbLf & "CaptureSound=False" & vbLf & settings & vbLf &
-                         "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf)
+        Return StartMain(DefaultIni(folder, "[MainSettings]" & vbLf & "CaptureSound=False" & vbLf & settings))
     End Function
 
     ''' <summary>Shows a borderless form of one colour at the given screen rectangle.</summary>
@@ -125,11 +120,11 @@ Public Class CaptureTests
         Dim main = Start("", "AutoSave=True")
         Dim text As String = Nothing
         WhenDialogOpens(Sub(d)
-                            text = DialogText(d)
+                            text = MessageText(d)
                             ClickButton(d, "OK")
                         End Sub)
         main.MITEM_Capture.PerformClick()
-        Assert.NotNull(text)
+        Assert.Contains("path to save images is not valid", text)
         Assert.Equal(3, main.MyTabControl.SelectedIndex)
     End Sub
 

@@ -99,7 +99,7 @@ Public Class HostJobsTests
         Dim version As String = Nothing
         WhenShown(Of ScrnSnap.Frm_About)(Sub(d)
                                              version = d.LBL_Version.Text
-                                             ClickLink(d.LLBL_Site)
+                                             Raise(d.LLBL_Site, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(d.LLBL_Site.Links(0), MouseButtons.Left))
                                              d.BTN_OK.PerformClick()
                                          End Sub)
         f.MITEM_About.PerformClick()

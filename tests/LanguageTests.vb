@@ -25,13 +25,12 @@ Public Class LanguageTests
     End Function
 
     ''' <summary>
-    ''' The text of the message box that the menu item opens (Mono's message box draws it, from
-    ''' the field msgbox_text, and holds no label).
+    ''' The text of the message box that the menu item opens.
     ''' </summary>
     Private Shared Function MessageOf(ByVal item As MenuItem) As String
         Dim text As String = Nothing
         TestHost.WhenDialogOpens(Sub(d)
-                                     text = CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d))
+                                     text = TestHost.MessageText(d)
                                      d.Close()
                                  End Sub)
         item.PerformClick()

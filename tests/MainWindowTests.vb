@@ -28,7 +28,7 @@ Public Class MainWindowTests
 
         Dim message As String = Nothing
         TestHost.WhenDialogOpens(Sub(d)
-                                     message = TestHost.DialogText(d)
+                                     message = TestHost.MessageText(d)
                                      TestHost.ClickButton(d, "OK")
                                  End Sub)
         Main.TB_FileName.Text = ""

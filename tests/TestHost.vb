@@ -18,13 +18,7 @@ Public Module TestHost
         CloseMain()
         SetCommandLine(If(args, {}))
         Directory.CreateDirectory(ShotDir)
-        If ini Is Nothing Then
-            ini = "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
-                  "[Misc]" & vbLf & "FilePath=" & ShotDir & vbLf & "FileName=Snap" & vbLf &
-                  "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
-                  "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
-                  "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf
-        End If
+        If ini Is Nothing Then ini = DefaultIni(ShotDir)
         File.WriteAllText(IniPath, ini)
         Dim f = My.MyProject.Forms.Frm_Main
         f.Show()
@@ -40,6 +34,18 @@ Public Module TestHost
         GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
             SetValue(My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)(args))
     End Sub
+
+    ''' <summary>
+    ''' Settings.ini of a later start: English, saving PNG files named Snap into the folder, full
+    ''' screen, Print Screen as hotkey, then the given lines.
+    ''' </summary>
+    Public Function DefaultIni(ByVal folder As String, Optional ByVal more As String = "") As String
+        Return "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
+               "[Misc]" & vbLf & "FilePath=" & folder & vbLf & "FileName=Snap" & vbLf &
+               "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
+               "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
+               "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf & more & vbLf
+    End Function
 
     ''' <summary>Closes the main window (its closing saves the settings) and forgets it.</summary>
     Public Sub CloseMain()
@@ -89,11 +95,15 @@ Public Module TestHost
         b.PerformClick()
     End Sub
 
-    ''' <summary>Text of a dialog: its title, its labels and, for Mono's message box, its message.</summary>
+    ''' <summary>Text of a dialog: its labels and its title.</summary>
     Public Function DialogText(ByVal dialog As Form) As String
-        Dim message = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        Return String.Join(" ", AllControls(dialog).OfType(Of Label)().Select(Function(c) c.Text)) & " " & dialog.Text &
-            If(message Is Nothing, "", " " & CStr(message.GetValue(dialog)))
+        Return String.Join(" ", AllControls(dialog).OfType(Of Label)().Select(Function(c) c.Text)) & " " & dialog.Text
+    End Function
+
+    ''' <summary>The message of a message box (Mono's draws it from msgbox_text: no label holds it).</summary>
+    Public Function MessageText(ByVal box As Form) As String
+        Dim field = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(field Is Nothing, DialogText(box), CStr(field.GetValue(box)))
     End Function
 
     ''' <summary>Raises a control's event as Windows Forms does, through its protected On... method.</summary>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Gives the test process what stubs/start gives the program: the Imgur stand-in (stubs/imgur) as
 ''' http_proxy, stubs/bin (mspaint.exe, xdg-open) first on PATH, and their log.
@@ -78,30 +76,9 @@ Public Module HostStandIns
         timer.Start()
     End Sub
 
-    ''' <summary>The text of a message box (Mono's draws it: no label holds it).</summary>
-    Public Function MessageText(ByVal box As Form) As String
-        Dim field = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return If(field Is Nothing, DialogText(box), CStr(field.GetValue(box)))
-    End Function
-
-    ''' <summary>Clicks a link label as a left mouse click does.</summary>
-    Public Sub ClickLink(ByVal label As LinkLabel)
-        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(label, {New LinkLabelLinkClickedEventArgs(label.Links(0), MouseButtons.Left)})
-    End Sub
-
-    ''' <summary>Raises a menu's Popup, as opening it does.</summary>
-    Public Sub OpenMenu(ByVal menu As MenuItem)
-        GetType(MenuItem).GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>StartMain's Settings.ini with more lines.</summary>
     Public Function Ini(ByVal more As String) As String
-        Return "[AppSLP]" & vbLf & "FirstRun=False" & vbLf & "PosX=10" & vbLf & "PosY=10" & vbLf &
-               "[Misc]" & vbLf & "FilePath=" & MyDir & vbLf & "FileName=Snap" & vbLf &
-               "[Filters]" & vbLf & "ImgFrmt=PNG (*.png)" & vbLf & "KeyVal=Prnt Scrn" & vbLf & "RectColor=Red" & vbLf &
-               "[RegionMode]" & vbLf & "FullScreen=True" & vbLf &
-               "[Language]" & vbLf & "AutoDetect=False" & vbLf & "English=True" & vbLf & more.Replace("|", vbLf) & vbLf
+        Return DefaultIni(MyDir, more.Replace("|", vbLf))
     End Function
 
     ''' <summary>A small picture to upload.</summary>
@@ -136,11 +113,11 @@ Public Class UploadTests
     Public Sub UploadNowShowsChosenLinkWhichCopiesOpensAndIsLogged()
         Dim f = StartMain()
         f.MITEM_ShareLink.PerformClick()
-        OpenMenu(f.MNU_Settings)
+        Raise(f.MNU_Settings, "OnPopup", EventArgs.Empty)
         Assert.False(f.MITEM_UpldNow.Enabled)
         Dim pic = Picture("upload now.png")
         f.SB_PathPanel.Text = pic
-        OpenMenu(f.MNU_Settings)
+        Raise(f.MNU_Settings, "OnPopup", EventArgs.Empty)
         Assert.True(f.MITEM_UpldNow.Enabled)
 
         Dim shown As String = Nothing, deleteLink As String = Nothing, opened As String() = Nothing
@@ -149,9 +126,9 @@ Public Class UploadTests
                             deleteLink = u.ImageToDelete
                             Assert.True(u.LLBL_URL.Enabled)
                             u.BTN_CopyURL.PerformClick()
-                            ClickLink(u.LLBL_URL)
+                            Raise(u.LLBL_URL, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(u.LLBL_URL.Links(0), MouseButtons.Left))
                             opened = Launched(1)
-                            ClickLink(u.LLBL_DeleteImage)
+                            Raise(u.LLBL_DeleteImage, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(u.LLBL_DeleteImage.Links(0), MouseButtons.Left))
                             opened = opened.Concat(Launched(1)).ToArray()
                             ClickButton(u, "Close")
                         End Sub)
