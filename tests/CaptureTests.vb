@@ -170,24 +170,27 @@ Public Class CaptureTests
 
     <Fact>
     Public Sub FixedRegionSavesTheAreaUnderTheFrame()
-        ' Opacity needs a compositing manager on X; the overlay sets it to 0 before capturing.
-        Using xcompmgr = Process.Start(New ProcessStartInfo("xcompmgr") With {.UseShellExecute = False})
-            Try
-                Pump(500)
-                Dim main = Start(Folder, "AutoSave=True")
-                Paint(Color.Blue, New Rectangle(300, 250, 680, 520))
-                main.MITEM_FixedRegn.PerformClick()
-                Pump(500)
-                Dim overlay = Application.OpenForms.OfType(Of ScrnSnap.Frm_FixedRegion)().Single()
-                Dim frame = overlay.FixedRegionCap1.Bounds
-                AllControls(overlay).OfType(Of Button)().Single().PerformClick()
-                Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
-                Assert.Equal(frame.Size, shot.Size)
-                AssertColour(Color.Blue, shot, New Point(0, 0), New Point(frame.Width \ 2, frame.Height \ 2), New Point(frame.Width - 1, frame.Height - 1))
-            Finally
-                xcompmgr.Kill()
-            End Try
+        Dim main = Start(Folder, "AutoSave=True")
+        main.Location = New Point(0, 0)
+        ' The frame opens in the screen's middle; this window lies under its left half only.
+        Paint(Color.Blue, New Rectangle(300, 250, 340, 520))
+        Dim screen As New Bitmap(Windows.Forms.Screen.PrimaryScreen.Bounds.Width, Windows.Forms.Screen.PrimaryScreen.Bounds.Height)
+        Using g = Graphics.FromImage(screen)
+            g.CopyFromScreen(0, 0, 0, 0, screen.Size)
         End Using
+        main.MITEM_FixedRegn.PerformClick()
+        Pump(500)
+        Dim overlay = Application.OpenForms.OfType(Of ScrnSnap.Frm_FixedRegion)().Single()
+        Dim frame = overlay.FixedRegionCap1.Bounds
+        AllControls(overlay).OfType(Of Button)().Single().PerformClick()
+        Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
+        Assert.Equal(frame.Size, shot.Size)
+        For y = 0 To frame.Height - 1
+            For x = 0 To frame.Width - 1
+                Assert.Equal(screen.GetPixel(frame.X + x, frame.Y + y).ToArgb(), shot.GetPixel(x, y).ToArgb())
+            Next
+        Next
+        AssertColour(Color.Blue, shot, New Point(0, 0))
     End Sub
 
 End Class

@@ -194,9 +194,12 @@ Public Class HostJobsTests
         Assert.Equal(File.ReadAllBytes(f.SB_PathPanel.Text), File.ReadAllBytes(Path.Combine(folder, "to ftp.png")))
     End Sub
 
-    ''' <summary>A wrong password shows the server's refusal and uploads nothing.</summary>
+    ''' <summary>
+    ''' A wrong password shows the server's refusal and uploads nothing; with no server listening,
+    ''' the message says why the connection failed.
+    ''' </summary>
     <Fact>
-    Public Sub UploadToFtpWithWrongPasswordShowsError()
+    Public Sub UploadToFtpFailuresShowTheReason()
         Dim f = StartMain()
         Dim folder = Path.Combine(MyDir, "ftp-" & Guid.NewGuid().ToString("N"))
         Dim port = StartFtp(folder)
@@ -204,6 +207,10 @@ Public Class HostJobsTests
         Dim shown = UploadToFtp(f, port, "wrong")
         Assert.Contains("530", shown)
         Assert.Empty(Directory.GetFiles(folder))
+
+        Process.Start("kill", CStr(Ftp.Id)).WaitForExit()
+        Ftp.WaitForExit()
+        Assert.Contains("connect", UploadToFtp(f, port, "snap"))
     End Sub
 
 End Class

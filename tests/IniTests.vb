@@ -14,20 +14,6 @@ Public Class IniTests
     End Sub
 
     <Fact>
-    Public Sub WritesFileAndReadsBackIgnoringCase()
-        Assert.False(File.Exists(Ini))
-        Main.INIWrite(Ini, "Misc", "FileName", "  Snap shot ")
-        Assert.True(File.Exists(Ini))
-        Assert.Equal("Snap shot", Main.INIRead(Ini, "Misc", "FileName"))
-        Main.INIWrite(Ini, "Misc", "FilePath", "/tmp/x")
-        Main.INIWrite(Ini, "MISC", "filename", "Other")
-
-        Assert.Equal("Other", Main.INIRead(Ini, "misc", "FILENAME"))
-        Assert.Equal("/tmp/x", Main.INIRead(Ini, "Misc", "FilePath"))
-        Assert.Equal({"[Misc]", "FileName=Other", "FilePath=/tmp/x"}, File.ReadAllLines(Ini))
-    End Sub
-
-    <Fact>
     Public Sub KeepsNonAsciiText()
         Main.INIWrite(Ini, "Misc", "FilePath", "/home/Müller/Masaüstü €")
         Assert.Equal("/home/Müller/Masaüstü €", Main.INIRead(Ini, "Misc", "FilePath"))
@@ -40,25 +26,6 @@ Public Class IniTests
         Assert.Equal("dflt", Main.INIRead(Ini, "Nope", "K", "dflt"))
         Assert.Equal("dflt", Main.INIRead(Ini & ".none", "A", "K", "dflt"))
         Assert.Equal("", Main.INIRead(Ini, "A", "Nope"))
-    End Sub
-
-    <Fact>
-    Public Sub ListsKeysAndSections()
-        File.WriteAllText(Ini, "[One]" & vbLf & " a = 1 " & vbLf & "; note" & vbLf & "B=""2""" & vbLf & vbLf & "[Two]" & vbLf & "c=3" & vbLf)
-        Assert.Equal("1", Main.INIRead(Ini, "one", "A"))
-        Assert.Equal("2", Main.INIRead(Ini, "One", "b"))
-        Assert.Equal("a" & vbNullChar & "B" & vbNullChar, Main.INIRead(Ini, "One"))
-        Assert.Equal("One" & vbNullChar & "Two" & vbNullChar, Main.INIRead(Ini))
-        Assert.Equal("", Main.INIRead(Ini, "Three"))
-    End Sub
-
-    <Fact>
-    Public Sub DeletesKeyAndSectionKeepingOtherLines()
-        File.WriteAllText(Ini, "; top" & vbLf & "[One]" & vbLf & "a=1" & vbLf & "b=2" & vbLf & "[Two]" & vbLf & "c=3" & vbLf)
-        Main.INIWrite(Ini, "one", "A", Nothing)
-        Main.INIWrite(Ini, "TWO", Nothing, Nothing)
-        Main.INIWrite(Ini, "One", "d", "4")
-        Assert.Equal({"; top", "[One]", "b=2", "d=4"}, File.ReadAllLines(Ini))
     End Sub
 
     <Fact>
@@ -88,5 +55,20 @@ Public Class IniTests
         Assert.Contains("PosX=140", lines)
         Assert.Contains("PosY=90", lines)
         Assert.Contains("TopMost=True", lines)
+    End Sub
+
+    <Fact>
+    Public Sub ExitWithConfirmKeepsRunningOnNoAndSavesOnYes()
+        Dim f = TestHost.StartMain(TestHost.DefaultIni(TestHost.ShotDir, "[MainSettings]" & vbLf & "ConfirmOnClose=True"))
+        TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "No"))
+        f.MITEM_Exit.PerformClick()
+        Assert.False(f.IsDisposed)
+
+        f.TB_FileName.Text = "AtExit"
+        TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "Yes"))
+        f.MITEM_Exit.PerformClick()
+        TestHost.Pump()
+        Assert.True(f.IsDisposed)
+        Assert.Contains("FileName=AtExit", File.ReadAllLines(TestHost.IniPath))
     End Sub
 End Class

@@ -160,6 +160,8 @@ Public Class LibraryTests
             Dim bm = Chart(ow)
             AssertColor(Color.Black, bm.GetPixel(264, 118))
             AssertColor(Highs(2), bm.GetPixel(254, 126))
+            ow.setBitmap(New Bitmap(64, 64))
+            Assert.Equal(New Size(480, 320), Chart(ow).Size)
         End Using
     End Sub
 

@@ -38,13 +38,26 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ClipboardItemsFollowTheClipboard()
-        ' Mono's clipboard keeps a picture for ContainsImage but hands none back (GetImage gives
-        ' Nothing), so saving it cannot be shown here; the menu state can.
-        Clipboard.SetImage(New Bitmap(8, 6))
+    Public Sub SaveClipboardSavesThePictureAndClearEmptiesIt()
+        Dim pic As New Bitmap(8, 6)
+        pic.SetPixel(2, 3, Color.Red)
+        pic.SetPixel(7, 5, Color.Blue)
+        Dim given = Path.Combine(TestHost.ShotDir, "clip-given.png"), saved = Path.Combine(TestHost.ShotDir, "clip-saved")
+        pic.Save(given, Imaging.ImageFormat.Png)
+        File.Delete(saved & ".png")
+        ' xclip stays in the background, holding the clipboard, as another program would.
+        Process.Start(New ProcessStartInfo("xclip", "-selection clipboard -t image/png -i " & given) With {.UseShellExecute = False}).WaitForExit()
         TestHost.Raise(Main.MNU_File, "OnPopup", EventArgs.Empty)
         Assert.True(Main.MITEM_SaveClip.Enabled)
         Assert.True(Main.MITEM_ClearClip.Enabled)
+
+        CaptureTests.SaveAs(saved)
+        Main.MITEM_SaveClip.PerformClick()
+        Dim back = CaptureTests.Picture(saved & ".png")
+        Assert.Equal(pic.Size, back.Size)
+        CaptureTests.AssertColour(Color.Red, back, New Point(2, 3))
+        CaptureTests.AssertColour(Color.Blue, back, New Point(7, 5))
+        CaptureTests.AssertColour(Color.FromArgb(0), back, New Point(0, 0))
 
         Main.MITEM_ClearClip.PerformClick()
         TestHost.Raise(Main.MNU_File, "OnPopup", EventArgs.Empty)

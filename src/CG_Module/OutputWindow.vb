@@ -373,7 +373,7 @@ Public Class OutputWindow
     Public Sub setBitmap(ByVal bm As Bitmap)
         ' The thumbnail is 3:2, 1.5 times the box height wide; a height of 320 gives a width of
         ' 480.
-        PicImage.Image = bm.GetThumbnailImage(PicImage.Height \ 2 * 3, PicImage.Height, Nothing, IntPtr.Zero)
+        PicImage.Image = bm.GetThumbnailImage((PicImage.Height \ 2) * 3, PicImage.Height, Nothing, IntPtr.Zero)
     End Sub
 
 #End Region

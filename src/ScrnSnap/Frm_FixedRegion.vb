@@ -55,6 +55,8 @@ Public Class Frm_FixedRegion
     Public Sub CaptureImage()
         ' Opacity is cleared first so the 40% tint is not copied into the image.
         Opacity = 0
+        Hide()
+        Frm_Main.DelayAfterCapturing()
 
         ' These bounds are relative to this form, and CopyFromScreen reads them as screen
         ' coordinates.

@@ -190,6 +190,7 @@ Partial Public Class Frm_Main
             INIWrite(App_Path() & "/Settings.ini", "AppSLP", "PosY", Me.Location.Y)
         End If
 
+        RemoveHandler Me.Resize, AddressOf Frm_Main_Resize
         ' Hiding the icon before exit keeps a stale icon from lingering in the notification area.
         If NotifyIcon1.Visible = True Then
             NotifyIcon1.Visible = False
@@ -207,7 +208,6 @@ Partial Public Class Frm_Main
             Select Case MsgBox(String_ConfirmCloseMsg, MsgBoxStyle.Question + MsgBoxStyle.YesNo)
                 Case MsgBoxResult.Yes
                     SaveOnExit()
-                    End
                 Case MsgBoxResult.No
                     e.Cancel = True
                 Case Else

@@ -46,7 +46,7 @@ Public Class Frm_UploadFTP
             Using response = CType(request.GetResponse(), FtpWebResponse)
                 MsgBox(String_UploadDone & Environment.NewLine & response.StatusDescription, MsgBoxStyle.Information)
             End Using
-        Catch ex As WebException When TypeOf ex.Response Is FtpWebResponse
+        Catch ex As WebException When TypeOf ex.Response Is FtpWebResponse AndAlso CType(ex.Response, FtpWebResponse).StatusDescription <> ""
             MsgBox(CType(ex.Response, FtpWebResponse).StatusDescription, MsgBoxStyle.Critical)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -73,7 +73,7 @@ Public Class Frm_WebCap
                 Dim OverwriteCheck As Boolean = False
                 ' This path must match the one used in Save below. Otherwise the check and the
                 ' write would refer to different files.
-                If FileExists(SavePath + "\" + Frm_Main.TB_FileName.Text + ".png") Then
+                If FileExists(SavePath + IO.Path.DirectorySeparatorChar + Frm_Main.TB_FileName.Text + ".png") Then
                     If CB_Overwrite.Checked = True Then
                         OverwriteCheck = True
                     Else
@@ -95,7 +95,7 @@ Public Class Frm_WebCap
                     OverwriteCheck = True
                 End If
                 If OverwriteCheck = True Then
-                    WBImage.Save(SavePath + "\" + Frm_Main.TB_FileName.Text + ".png", ImageFormat.Png)
+                    WBImage.Save(SavePath + IO.Path.DirectorySeparatorChar + Frm_Main.TB_FileName.Text + ".png", ImageFormat.Png)
                 End If
                 WBImage.Dispose()
                 ImageCaptured = True
