@@ -193,4 +193,45 @@ Public Class CaptureTests
         AssertColour(Color.Blue, shot, New Point(0, 0))
     End Sub
 
+    ''' <summary>
+    ''' File > Web Capture saves the whole page, taller than the screen, as the file name's PNG in the
+    ''' save folder (through the browser-engine stand-in, stubs/webkit); a second capture asks before
+    ''' overwriting, and No keeps the first file.
+    ''' </summary>
+    <Fact>
+    Public Sub WebCaptureSavesTheWholePageAndAsksBeforeOverwriting()
+        Directory.CreateDirectory(Folder)
+        Dim page = Path.Combine(Folder, "page.html")
+        File.WriteAllText(page, "<html><body style=""margin:0""><div style=""height:1500px""></div>" &
+                                "<div style=""position:absolute;left:100px;top:1200px;width:50px;height:50px;background:#00ff00""></div></body></html>")
+        Dim main = Start(Folder, "")
+        Dim saved = Path.Combine(Folder, "Snap.png")
+        Dim first As Byte() = Nothing, enabled = False, asked As String = Nothing
+        WhenShown(Of ScrnSnap.Frm_WebCap)(Sub(d)
+                                              d.CB_Overwrite.Checked = False
+                                              d.TB_URL.Text = "file://" & page
+                                              d.BTN_Capture.PerformClick()
+                                              PumpUntil(Function() File.Exists(saved) AndAlso d.TB_URL.Enabled)
+                                              first = File.ReadAllBytes(saved)
+                                              enabled = d.BTN_Capture.Enabled AndAlso d.CB_Overwrite.Enabled
+                                              WhenDialogOpens(Sub(m)
+                                                                  asked = MessageText(m)
+                                                                  ClickButton(m, "No")
+                                                              End Sub)
+                                              d.BTN_Capture.PerformClick()
+                                              PumpUntil(Function() d.TB_URL.Enabled)
+                                              d.Close()
+                                          End Sub)
+        main.MITEM_WebCap.PerformClick()
+        Assert.True(enabled)
+        Using shot As New Bitmap(New MemoryStream(first))
+            ' wkhtmltoimage lays pages out 1024 pixels wide.
+            Assert.Equal(New Size(1024, 1500), shot.Size)
+            AssertColour(Color.Lime, shot, New Point(100, 1200), New Point(149, 1249))
+            AssertColour(Color.White, shot, New Point(99, 1200), New Point(150, 1250))
+        End Using
+        Assert.Equal("Overwrite 'Snap.png'?", asked)
+        Assert.Equal(first, File.ReadAllBytes(saved))
+    End Sub
+
 End Class
