@@ -57,7 +57,7 @@ namespace Mono.WebKit
             var start = new ProcessStartInfo("wkhtmltoimage", "-q -f png \"" + url + "\" \"" + file + "\"") { UseShellExecute = false };
             start.EnvironmentVariables["QT_QPA_PLATFORM"] = "offscreen";
             start.EnvironmentVariables.Remove("http_proxy");
-            Process.Start(start).WaitForExit();
+            using (var process = Process.Start(start)) process.WaitForExit();
             try
             {
                 if (new FileInfo(file).Length == 0) return null;
