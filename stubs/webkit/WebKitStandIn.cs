@@ -42,10 +42,14 @@ namespace Mono.WebKit
 
         internal void Open(string url)
         {
-            Bitmap picture = url == "about:blank" ? null : RenderPage(url);
             page?.Dispose();
-            page = picture;
-            var body = picture == null && url != "about:blank" ? null : new PageElement(picture?.Size ?? Size.Empty);
+            page = null;
+            var body = new PageElement(Size.Empty);
+            if (url != "about:blank")
+            {
+                page = RenderPage(url);
+                body = page == null ? null : new PageElement(page.Size);
+            }
             document = new PageDocument(url, body);
             host.Invalidate();
             host.BeginInvoke((Action)(() => LoadFinished?.Invoke(this, new LoadFinishedEventArgs(url))));
