@@ -234,4 +234,23 @@ Public Class CaptureTests
         Assert.Equal(first, File.ReadAllBytes(saved))
     End Sub
 
+    <Fact>
+    Public Sub WebCaptureShowsItsMessageForAnAddressThatIsNoUri()
+        Dim main = Start(Folder, "")
+        Dim shown As String = Nothing, enabled = False
+        WhenShown(Of ScrnSnap.Frm_WebCap)(Sub(d)
+                                              d.TB_URL.Text = "not a url"
+                                              WhenDialogOpens(Sub(m)
+                                                                  shown = MessageText(m)
+                                                                  ClickButton(m, "OK")
+                                                              End Sub)
+                                              d.BTN_Capture.PerformClick()
+                                              enabled = d.TB_URL.Enabled AndAlso d.BTN_Capture.Enabled AndAlso d.CB_Overwrite.Enabled
+                                              d.Close()
+                                          End Sub)
+        main.MITEM_WebCap.PerformClick()
+        Assert.Equal("Unsupported URL format!", shown)
+        Assert.True(enabled)
+    End Sub
+
 End Class

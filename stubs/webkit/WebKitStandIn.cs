@@ -9,8 +9,10 @@
 // package), which renders the whole page to a PNG, offscreen and without http_proxy. The control
 // then paints that picture at 0,0, the body's scroll size is the picture's size, and LoadFinished
 // follows on the UI thread, after Navigate has returned. about:blank is an empty page; a page that
-// gives no picture has no body. Only what the control calls on that path does something; the
-// other members do nothing or give null.
+// gives no picture has no body. An address that is no absolute URI is refused with new Uri's
+// UriFormatException before anything is rendered or reported, as Mono's Navigate passes it on to
+// the caller. Only what the control calls on that path does something; the other members do
+// nothing or give null.
 using System;
 using System.Diagnostics;
 using System.Drawing;
@@ -42,6 +44,7 @@ namespace Mono.WebKit
 
         internal void Open(string url)
         {
+            new Uri(url);
             page?.Dispose();
             page = null;
             var body = new PageElement(Size.Empty);
