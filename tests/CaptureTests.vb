@@ -86,6 +86,7 @@ Public Class CaptureTests
         shot = Picture(Path.Combine(Folder, "Snap3.png"))
         Assert.Equal(New Size(200, 150), shot.Size)
         AssertColour(Color.Red, shot, New Point(0, 0), New Point(199, 149))
+        Assert.DoesNotContain(Path.Combine(Folder, "Snap2.png"), main.MITEM_RcntImgs.MenuItems.Cast(Of MenuItem)().Select(Function(m) CStr(m.Tag)))
         main.Visible = True
 
         ' custom: drag on the overlay
@@ -107,12 +108,33 @@ Public Class CaptureTests
         Dim main = Start(Folder, "AutoSave=False" & vbLf & "CopyImagePath=True")
         Paint(Color.Lime, New Rectangle(500, 500, 100, 100))
         Directory.CreateDirectory(Folder)
-        Dim file = Path.Combine(Folder, "asked.png")
-        SaveAs(file)
+        Dim file = Path.Combine(Folder, "asked.bmp")
+        SaveAs(file, 3)
         main.MITEM_Capture.PerformClick()
+        Assert.Equal(ImageFormat.Bmp.Guid, Picture(file).RawFormat.Guid)
         AssertColour(Color.Lime, Picture(file), New Point(550, 550))
         Assert.Equal(file, main.SB_PathPanel.Text)
         Assert.Equal(file, Clipboard.GetText())
+    End Sub
+
+    ''' <summary>
+    ''' Capture delay on with no delay value in Settings.ini captures at once; a save folder that
+    ''' can't be written to (/proc, not even by root) gets a message saying why nothing was saved.
+    ''' </summary>
+    <Fact>
+    Public Sub CaptureWithoutDelayValueSavesAndFailedSaveSaysWhy()
+        Dim main = StartMain(DefaultIni(Folder, "[MainSettings]" & vbLf & "CaptureSound=False" & vbLf & "AutoSave=True" & vbLf & "CaptureDelay=True").Replace("[Filters]" & vbLf, "[Filters]" & vbLf & "TimeDelay=" & vbLf))
+        main.MITEM_Capture.PerformClick()
+        Assert.True(File.Exists(Path.Combine(Folder, "Snap1.png")))
+
+        main = Start("/proc", "AutoSave=True")
+        Dim shown As String = Nothing
+        WhenDialogOpens(Sub(d)
+                            shown = MessageText(d)
+                            d.Close()
+                        End Sub)
+        main.MITEM_Capture.PerformClick()
+        Assert.NotNull(shown)
     End Sub
 
     <Fact>
@@ -145,19 +167,24 @@ Public Class CaptureTests
         Dim main = Start(Folder, "AutoSave=True")
         Dim green = Paint(Color.Green, New Rectangle(800, 200, 120, 90))
         Dim hidden As Boolean
+        ' Drags the finder onto the green window and releases it there; answer runs before the release.
+        Dim drag = Sub(d As Form, answer As Action)
+                       Dim finder = AllControls(d).First(Function(x) x.Name = "PB_Finder")
+                       Dim p = finder.PointToScreen(New Point(finder.Width \ 2, finder.Height \ 2))
+                       Xdo("mousemove " & p.X & " " & p.Y)
+                       Xdo("mousedown 1")
+                       Xdo("mousemove 850 240")
+                       Xdo("mousemove 860 250")
+                       answer()
+                       Xdo("mouseup 1", 500)
+                       ClickButton(d, "OK")
+                   End Sub
         WhenDialogOpens(Sub(d)
                             Dim c = AllControls(d)
                             CType(c.First(Function(x) x.Name = "CB_TransHighlight"), CheckBox).Checked = True
                             CType(c.First(Function(x) x.Name = "CB_Hide"), CheckBox).Checked = True
                             hidden = Not main.Visible
-                            Dim finder = c.First(Function(x) x.Name = "PB_Finder")
-                            Dim p = finder.PointToScreen(New Point(finder.Width \ 2, finder.Height \ 2))
-                            Xdo("mousemove " & p.X & " " & p.Y)
-                            Xdo("mousedown 1")
-                            Xdo("mousemove 850 240")
-                            Xdo("mousemove 860 250")
-                            Xdo("mouseup 1", 500)
-                            ClickButton(d, "OK")
+                            drag(d, Sub() Return)
                         End Sub)
         main.MITEM_ObjCap.PerformClick()
         Assert.True(hidden)
@@ -166,6 +193,14 @@ Public Class CaptureTests
         Assert.Equal(green.ClientSize, shot.Size)
         AssertColour(Color.Green, shot, New Point(0, 0), New Point(119, 89))
         Assert.Equal("True", main.INIRead(IniPath, "ObjCap", "TransHighlight"))
+
+        ' without auto-save a dialog asks, and the file is of the type picked there
+        main.MITEM_AutoSveImg.PerformClick()
+        WhenDialogOpens(Sub(d) drag(d, Sub() SaveAs(Path.Combine(Folder, "window.bmp"), 3)))
+        main.MITEM_ObjCap.PerformClick()
+        shot = Picture(Path.Combine(Folder, "window.bmp"))
+        Assert.Equal(ImageFormat.Bmp.Guid, shot.RawFormat.Guid)
+        AssertColour(Color.Green, shot, New Point(0, 0), New Point(119, 89))
     End Sub
 
     <Fact>
@@ -181,7 +216,10 @@ Public Class CaptureTests
         main.MITEM_FixedRegn.PerformClick()
         Pump(500)
         Dim overlay = Application.OpenForms.OfType(Of ScrnSnap.Frm_FixedRegion)().Single()
-        Dim frame = overlay.FixedRegionCap1.Bounds
+        ' As on a machine whose other screen lies left of and above this one.
+        overlay.Location = New Point(-100, -50)
+        Pump(300)
+        Dim frame = overlay.RectangleToScreen(overlay.FixedRegionCap1.Bounds)
         AllControls(overlay).OfType(Of Button)().Single().PerformClick()
         Dim shot = Picture(Path.Combine(Folder, "Snap1.png"))
         Assert.Equal(frame.Size, shot.Size)
@@ -234,10 +272,11 @@ Public Class CaptureTests
         Assert.Equal(first, File.ReadAllBytes(saved))
     End Sub
 
+    ''' <summary>An address that is no URI gets the form's own message; a page that can't be had, the reason.</summary>
     <Fact>
     Public Sub WebCaptureShowsItsMessageForAnAddressThatIsNoUri()
         Dim main = Start(Folder, "")
-        Dim shown As String = Nothing, enabled = False
+        Dim shown As String = Nothing, enabled = False, failed As String = Nothing
         WhenShown(Of ScrnSnap.Frm_WebCap)(Sub(d)
                                               d.TB_URL.Text = "not a url"
                                               WhenDialogOpens(Sub(m)
@@ -246,11 +285,20 @@ Public Class CaptureTests
                                                               End Sub)
                                               d.BTN_Capture.PerformClick()
                                               enabled = d.TB_URL.Enabled AndAlso d.BTN_Capture.Enabled AndAlso d.CB_Overwrite.Enabled
+                                              d.TB_URL.Text = "http://127.0.0.1:2/"
+                                              WhenDialogOpens(Sub(m)
+                                                                  failed = MessageText(m)
+                                                                  ClickButton(m, "OK")
+                                                              End Sub)
+                                              d.BTN_Capture.PerformClick()
+                                              PumpUntil(Function() d.TB_URL.Enabled, 30000)
                                               d.Close()
                                           End Sub)
         main.MITEM_WebCap.PerformClick()
         Assert.Equal("Unsupported URL format!", shown)
         Assert.True(enabled)
+        Assert.NotNull(failed)
+        Assert.False(File.Exists(Path.Combine(Folder, "Snap.png")))
     End Sub
 
 End Class

@@ -53,7 +53,7 @@ Public Class HostJobsTests
         Assert.True(f.MITEM_ToCntxtMnu.Checked)
         For Each t In Types
             Using k = Registry.ClassesRoot.OpenSubKey("SystemFileAssociations\" & t & "\shell\Upload to Imgur\command")
-                Assert.Equal(Application.ExecutablePath & " ""%1""", k.GetValue(Nothing))
+                Assert.Equal("""" & Application.ExecutablePath & """ ""%1""", k.GetValue(Nothing))
             End Using
         Next
         Assert.Equal("True", IniValue("ImgurUpload", "ImgurContextMenu"))

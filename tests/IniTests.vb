@@ -59,10 +59,18 @@ Public Class IniTests
 
     <Fact>
     Public Sub ExitWithConfirmKeepsRunningOnNoAndSavesOnYes()
-        Dim f = TestHost.StartMain(TestHost.DefaultIni(TestHost.ShotDir, "[MainSettings]" & vbLf & "ConfirmOnClose=True"))
+        Dim f = TestHost.StartMain(TestHost.DefaultIni(TestHost.ShotDir, "[MainSettings]" & vbLf & "ConfirmOnClose=True" & vbLf & "AutoSave=True" & vbLf & "CaptureSound=False"))
         TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "No"))
         f.MITEM_Exit.PerformClick()
         Assert.False(f.IsDisposed)
+
+        ' from the tray, after its Capture Screen hid the window: No keeps the icon that leads back
+        f.CMNU_CaptureScrn.PerformClick()
+        Assert.False(f.Visible)
+        TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "No"))
+        f.CMNU_Exit.PerformClick()
+        Assert.False(f.IsDisposed)
+        Assert.True(f.NotifyIcon1.Visible)
 
         f.TB_FileName.Text = "AtExit"
         TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "Yes"))

@@ -83,6 +83,10 @@ Public Class MainWindowTests
         Dim reloaded As New ScrnSnap.MRUMenu(other, Main) With {.FileName = Main._MRU.FileName}
         reloaded.Load()
         Assert.Equal({a, b}, other.MenuItems.Cast(Of MenuItem)().Take(2).Select(Function(m) CStr(m.Tag)))
+        ' with relative paths, a file in the program's folder is saved too
+        reloaded.StoreRelativePaths = True
+        reloaded.AddItem(TestHost.AppDir & "\a.png")
+        reloaded.Save()
 
         TestHost.WhenDialogOpens(Sub(d) TestHost.ClickButton(d, "Yes"))
         clearItem.PerformClick()

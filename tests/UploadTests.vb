@@ -154,6 +154,17 @@ Public Class UploadTests
                         End Sub)
         f.MITEM_RcntUplds.PerformClick()
         Assert.Equal(File.ReadAllLines(UploadLog).Single().Split("|"c), listed)
+
+        ' an upload that fails shows why, and no link
+        f.SB_PathPanel.Text = Path.Combine(MyDir, "missing.png")
+        f.MITEM_UpldNow.PerformClick()
+        Dim failure As String = Nothing
+        WhenDialogOpens(Sub(d)
+                            failure = MessageText(d)
+                            d.Close()
+                        End Sub)
+        PumpUntil(Function() failure IsNot Nothing)
+        Assert.Contains("missing.png", failure)
     End Sub
 
     ''' <summary>

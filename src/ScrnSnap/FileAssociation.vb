@@ -73,14 +73,14 @@ Public Class FileAssociation
 
         ' Keys under SystemFileAssociations apply to an extension whatever program owns it, so the
         ' entry appears for each listed image type.
-        RegisterLink("SystemFileAssociations\.jpg", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.jpeg", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.bmp", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.png", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.gif", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.tif", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.wmf", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
-        RegisterLink("SystemFileAssociations\.emf", "Upload to Imgur", "Upload to Imgur", Application.ExecutablePath & " ""%1""")
+        RegisterLink("SystemFileAssociations\.jpg", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.jpeg", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.bmp", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.png", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.gif", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.tif", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.wmf", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
+        RegisterLink("SystemFileAssociations\.emf", "Upload to Imgur", "Upload to Imgur", """" & Application.ExecutablePath & """ ""%1""")
     End Sub
 
     Public Sub RemoveFromType()

@@ -58,9 +58,8 @@ Public Class Frm_FixedRegion
         Hide()
         Frm_Main.DelayAfterCapturing()
 
-        ' These bounds are relative to this form, and CopyFromScreen reads them as screen
-        ' coordinates.
-        Dim captureRect As Rectangle = Me.FixedRegionCap1.Bounds
+        ' The frame's bounds are relative to this form; CopyFromScreen needs screen coordinates.
+        Dim captureRect As Rectangle = Me.RectangleToScreen(Me.FixedRegionCap1.Bounds)
 
         Using bmpScreen As New Bitmap(captureRect.Width, captureRect.Height, PixelFormat.Format32bppArgb)
             Using grpBitmap As Graphics = Graphics.FromImage(bmpScreen)
@@ -136,7 +135,6 @@ Public Class Frm_FixedRegion
             CaptureImage()
             TopMost = False
             Visible = False
-            If Frm_Main.MITEM_AutoUpld.Checked Then Frm_Main.MITEM_UpldNow.PerformClick()
         End If
 
     End Sub

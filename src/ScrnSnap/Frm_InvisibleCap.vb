@@ -178,6 +178,7 @@ Public Class Frm_InvisibleCap
             area.Xor(rect)
         End If
         e.Graphics.FillRegion(Brushes.DarkGray, area)
+        area.Dispose()
 
         e.Graphics.DrawLine(_P, _MP.X, 0, _MP.X, Me.Size.Height)
         e.Graphics.DrawLine(_P, 0, _MP.Y, Me.Size.Width, _MP.Y)
@@ -202,21 +203,23 @@ Public Class Frm_InvisibleCap
                 G.DrawRectangle(_P, RSel)
                 ' The size label sits 10 px right of and below the selection's corner. If no
                 ' language is checked, no label is drawn.
+                Dim LabelBrush As New SolidBrush(_P.Color)
                 If Frm_Main.MITEM_English.Checked = True Then
-                    G.DrawString(String.Format("Width : {0} Height : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("Width : {0} Height : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Spanish.Checked = True Then
-                    G.DrawString(String.Format("Anchura : {0} Altura : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("Anchura : {0} Altura : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Turkish.Checked = True Then
-                    G.DrawString(String.Format("Genislik : {0} Yükseklik : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("Genislik : {0} Yükseklik : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Chinese.Checked = True Then
-                    G.DrawString(String.Format("宽度 : {0} 高度 : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("宽度 : {0} 高度 : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Korean.Checked = True Then
-                    G.DrawString(String.Format("너비 : {0} 신장 : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("너비 : {0} 신장 : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Russian.Checked = True Then
-                    G.DrawString(String.Format("ширина : {0} высота : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("ширина : {0} высота : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 ElseIf Frm_Main.MITEM_Greek.Checked = True Then
-                    G.DrawString(String.Format("πλάτος : {0} ύψος : {1}", RSel.Width, RSel.Height), Me.Font, New SolidBrush(_P.Color), New Point(RSel.Right + 10, RSel.Bottom + 10))
+                    G.DrawString(String.Format("πλάτος : {0} ύψος : {1}", RSel.Width, RSel.Height), Me.Font, LabelBrush, New Point(RSel.Right + 10, RSel.Bottom + 10))
                 End If
+                LabelBrush.Dispose()
 
             End If
         End If

@@ -4,6 +4,7 @@ Namespace ScrnSnap
 Public Class Frm_InvisibleHotkey
     Public Sub hotkey_unload()
         HotkeyAPI.UnregisterHotkey(Me.Handle, KeyID)
+        HotkeyAPI.GlobalDeleteAtom(KeyID)
     End Sub
     Public Sub Hotkey_Load()
         KeyModifiers_Reg = FSModifiers

@@ -558,10 +558,12 @@ Partial Public Class Frm_Main
                 ' the key is absent, and any failure here is swallowed.
                 regShell = regKey.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
                 regShell.SetValue("ScrnSnap", Application.ExecutablePath)
+                regShell.Close()
             Else
                 MITEM_StrtWindows.Checked = False
                 regShell = regKey.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
                 regShell.SetValue("ScrnSnap", "<NonRun>")
+                regShell.Close()
             End If
             ' Skipped if the registry write throws, while the menu check has already been toggled.
             INIWrite(App_Path() & "/Settings.ini", "MainSettings", "StartWithWindows", MITEM_StrtWindows.Checked)
@@ -614,10 +616,11 @@ Partial Public Class Frm_Main
     End Sub
 
     Private Sub CMNU_Exit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CMNU_Exit.Click
-        ' The icon is hidden first, so it is gone even if closing is then cancelled at the confirm
-        ' prompt.
+        ' The icon is hidden first, and comes back if closing is cancelled at the confirm prompt,
+        ' so the hidden window can still be reached.
         NotifyIcon1.Visible = False
         MITEM_Exit.PerformClick()
+        If Not IsDisposed Then NotifyIcon1.Visible = True
     End Sub
 
     Private Sub CMNU_Restore_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CMNU_Restore.Click

@@ -47,7 +47,9 @@ Partial Public Class Frm_Main
     End Sub
 
     Public Overloads Function ToBase64Image(ByVal path As String) As String
-        Return ToBase64Image(System.Drawing.Image.FromFile(path))
+        Using image = System.Drawing.Image.FromFile(path)
+            Return ToBase64Image(image)
+        End Using
     End Function
 
     Public Overloads Function ToBase64Image(ByVal image As System.Drawing.Image) As String
@@ -99,8 +101,8 @@ Partial Public Class Frm_Main
             requestStream.Write(postData, 0, postData.Length)
             requestStream.Close()
 
-            ' GetResponse throws on a non-success status. The Catch below swallows it, so the link
-            ' fields keep whatever the previous upload left in them.
+            ' GetResponse throws on a non-success status. The Catch below hands it on to
+            ' RunWorkerCompleted, which shows it instead of the links.
             Dim respStreamReader As System.IO.StreamReader = New System.IO.StreamReader((request.GetResponse).GetResponseStream)
             Dim readString As String = respStreamReader.ReadToEnd
             requestStream.Close()
@@ -130,11 +132,14 @@ Partial Public Class Frm_Main
                 Return
             End If
         Catch ex As Exception
+            ' Rethrown, the error reaches RunWorkerCompleted as e.Error.
+            Throw
         End Try
     End Sub
 
     ''' <summary>
-    ''' Runs on the UI thread after DoWork ends, even when DoWork swallowed an error. The tray icon
+    ''' Runs on the UI thread after DoWork ends. A failed upload shows its error instead of the link
+    ''' dialog, and a command-line upload then ends as the dialog's closing ends it. The tray icon
     ''' stays visible only while the form is hidden (Opacity 0).
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
@@ -145,6 +150,14 @@ Partial Public Class Frm_Main
         End If
         If MITEM_UpldNow.Enabled = False Then
             MITEM_UpldNow.Enabled = True
+        End If
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+            If Me.Opacity = 0.0 Then
+                NotifyIcon1.Visible = False
+                End
+            End If
+            Return
         End If
 
         ' Only one link type is normally checked. If none is, the label keeps its previous text.
@@ -222,7 +235,7 @@ Partial Public Class Frm_Main
                 Save_SaveClipboardImage.FileName = "MyImage"
                 Save_SaveClipboardImage.Filter = "PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf"
                 If Save_SaveClipboardImage.ShowDialog() = DialogResult.OK Then
-                    img_ClipboardImageSaver.Save(Save_SaveClipboardImage.FileName)
+                    img_ClipboardImageSaver.Save(Save_SaveClipboardImage.FileName, {Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Wmf, Imaging.ImageFormat.Emf}(Save_SaveClipboardImage.FilterIndex - 1))
                     SB_PathPanel.Text = Save_SaveClipboardImage.FileName
                     _MRU.AddItem(SB_PathPanel.Text)
                 End If
@@ -277,9 +290,8 @@ Partial Public Class Frm_Main
             ' The form is minimized and then the code waits, so the window is out of the shot.
             Me.WindowState = FormWindowState.Minimized
             If MITEM_UseDly.Checked = True Then
-                ' CInt throws on a non-numeric delay. The outer Catch then ends the capture with
-                ' no message.
-                Wait(CInt(Frm_TimeDelay.TB_DelayValue.Text))
+                ' Val reads an empty or non-numeric delay as no delay.
+                Wait(CInt(Val(Frm_TimeDelay.TB_DelayValue.Text)))
             Else
                 Wait(500)
             End If
@@ -354,9 +366,14 @@ Partial Public Class Frm_Main
                     CapFromMenu = False
                 End If
                 Save_ScreenCaptureSaveFileDialog.Dispose()
+                On_ScreenCapturePictureBox.Image.Dispose()
             End If
+            On_ScreenCapturePictureBox.Dispose()
         Catch ex As Exception
-
+            ' A failed capture or save is shown, and the window comes back as after a capture.
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Me.WindowState = FormWindowState.Normal
+            CapFromMenu = False
         End Try
     End Sub
 

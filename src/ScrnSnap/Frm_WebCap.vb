@@ -56,6 +56,7 @@ Public Class Frm_WebCap
         Dim OverwriteString2 As String = "Αντικατάσταση '"
         ' Both the Try and the Catch set ImageCaptured to True, so the body runs once per
         ' completed page.
+        Dim WBImage As Bitmap = Nothing
         Do
             Try
                 Dim IHeight As Integer = WebBrowser1.Document.Body.ScrollRectangle.Height
@@ -64,7 +65,7 @@ Public Class Frm_WebCap
                 ' whole page rather than a visible window. For example, a 1024 by 3000 page gives
                 ' a 1024 by 3000 bitmap.
                 WebBrowser1.Size = New System.Drawing.Size(IWidth, IHeight)
-                Dim WBImage As New Bitmap(IWidth, IHeight)
+                WBImage = New Bitmap(IWidth, IHeight)
                 WebBrowser1.DrawToBitmap(WBImage, New Rectangle(0, 0, WBImage.Width, WBImage.Height))
                 If FolderExists(SavePath) Then
                 Else
@@ -97,15 +98,16 @@ Public Class Frm_WebCap
                 If OverwriteCheck = True Then
                     WBImage.Save(SavePath + IO.Path.DirectorySeparatorChar + Frm_Main.TB_FileName.Text + ".png", ImageFormat.Png)
                 End If
-                WBImage.Dispose()
                 ImageCaptured = True
                 ServerReturn = True
             Catch ex As Exception
                 ' Any failure, such as a missing Body, a zero-sized page that Bitmap rejects, or a
-                ' failed save, ends the capture silently with ServerReturn set to False.
+                ' failed save, is shown and ends the capture with ServerReturn set to False.
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
                 ImageCaptured = True
                 ServerReturn = False
             Finally
+                If WBImage IsNot Nothing Then WBImage.Dispose()
             End Try
         Loop Until ImageCaptured = True
         ' The flag is cleared before the about:blank navigation, so that page's own
@@ -134,10 +136,14 @@ Public Class Frm_WebCap
                     MsgBox("Uyumsuz URL biçimi!", MsgBoxStyle.Exclamation)
                 ElseIf Frm_Main.MITEM_Chinese.Checked = True Then
                     MsgBox("网址格式不受支持!", MsgBoxStyle.Exclamation)
+                ElseIf Frm_Main.MITEM_Korean.Checked = True Then
+                    MsgBox("지원되지 않는 URL 형식입니다!", MsgBoxStyle.Exclamation)
                 ElseIf Frm_Main.MITEM_Russian.Checked = True Then
                     MsgBox("Неподдерживаемый формат адреса!", MsgBoxStyle.Exclamation)
                 ElseIf Frm_Main.MITEM_Greek.Checked = True Then
                     MsgBox("Μη υποστηριζόμενη μορφή URL!", MsgBoxStyle.Exclamation)
+                Else
+                    MsgBox("Unsupported URL format!", MsgBoxStyle.Exclamation)
                 End If
             Finally
             End Try
@@ -201,10 +207,12 @@ Public Class Frm_WebCap
         AddHandler WebBrowser1.DocumentCompleted, AddressOf WebBrowser1_DocumentCompleted
     End Sub
 
-    Private Sub MyWebcapture_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    ''' <summary>
+    ''' Disposed once closed, so the next Web Capture builds the form anew.
+    ''' </summary>
+    Private Sub MyWebcapture_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         RemoveHandler WebBrowser1.DocumentCompleted, AddressOf WebBrowser1_DocumentCompleted
         Me.Dispose()
-        Me.Close()
     End Sub
 
 End Class

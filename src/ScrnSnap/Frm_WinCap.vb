@@ -170,8 +170,8 @@ Public Class Frm_WinCap
                 ' Get image of the selection and save it
                 Dim bmp As Image = GetWindowCaptureAsBitmap(handle)
 
-                ' A failure while saving, launching Paint, copying or uploading skips the
-                ' remaining steps, but the finder image and highlight are still reset below.
+                ' A failure while saving, launching Paint, copying or uploading is shown and skips
+                ' the remaining steps, but the finder image and highlight are still reset below.
                 Try
 
                     ' Save screensnap
@@ -196,8 +196,8 @@ Public Class Frm_WinCap
                             SaveFile.Filter = "PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf"
                             If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
-                                ' Save the screensnap
-                                bmp.Save(SaveFile.FileName)
+                                ' Saved in the format of the chosen filter (FilterIndex is 1-based).
+                                bmp.Save(SaveFile.FileName, {Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Wmf, Imaging.ImageFormat.Emf}(SaveFile.FilterIndex - 1))
 
                                 ' Set the path of the newly saved image
                                 Frm_Main.SB_PathPanel.Text = SaveFile.FileName
@@ -206,6 +206,7 @@ Public Class Frm_WinCap
                                 Frm_Main._MRU.AddItem(Frm_Main.SB_PathPanel.Text)
 
                             End If
+                            SaveFile.Dispose()
                         End If
 
                         If Frm_Main.MITEM_LnchPaint.Checked Then
@@ -243,7 +244,9 @@ Public Class Frm_WinCap
                     End If
 
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                 End Try
+                If Not bmp Is Nothing Then bmp.Dispose()
 
             Catch ex As Exception
             End Try

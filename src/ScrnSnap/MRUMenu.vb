@@ -237,7 +237,8 @@ Public Class MRUMenu
             End If
 
             Dim fDirPartCount As Integer
-            For fDirPartCount = 1 To Math.Max(FilesplitPath.Length, ApplicationsplitPath.Length) - 1
+            ' Compares no further than the application folder's parent and the file's own folder.
+            For fDirPartCount = 1 To Math.Min(FilesplitPath.Length, ApplicationsplitPath.Length) - 2
                 If FilesplitPath(fDirPartCount) <> ApplicationsplitPath(fDirPartCount) Then Exit For
             Next
 
@@ -319,8 +320,8 @@ Public Class MRUMenu
                 ' temp shortened name
                 Dim sName = FilePath
 
-                ' check that file path is larger than len
-                If FilePath.Length - len > 0 Then
+                ' only a path longer than Width is shortened
+                If FilePath.Length > Width Then
                     sName = FilePath.Substring(0, show) & "…" & FilePath.Substring(FilePath.Length - len)
                 End If
 

@@ -59,19 +59,20 @@ TRYNEXTFILE1:
             Dim ActiveFileName As String
 
             If Frm_Main.MITEM_UseDly.Checked Then
-                ' CInt throws if the delay box holds non-numeric text.
-                Wait(CInt(Frm_TimeDelay.TB_DelayValue.Text))
+                ' Val reads an empty or non-numeric delay box as no delay.
+                Wait(CInt(Val(Frm_TimeDelay.TB_DelayValue.Text)))
                 ' For example "C:\Shots", "Snap" and 7 give "C:\Shots\Snap7.png" on Windows.
                 ' Format "0" adds no padding, so 10 follows 9.
                 ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
-                Frm_Main._MRU.AddItem(ActiveFileName)
+                ' A taken name, tried again below, does not go into the recent list.
+                If Not IO.File.Exists(ActiveFileName) Then Frm_Main._MRU.AddItem(ActiveFileName)
             Else
                 ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
-                Frm_Main._MRU.AddItem(ActiveFileName)
+                If Not IO.File.Exists(ActiveFileName) Then Frm_Main._MRU.AddItem(ActiveFileName)
             End If
 
             ' Errors from the sound, status text or clipboard are swallowed so they never stop a

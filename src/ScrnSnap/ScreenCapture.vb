@@ -143,7 +143,7 @@ Public Class ScreenCapture
     End Class
 
     ''' <summary>
-    ''' Any exception here is swallowed, so a failed capture or save shows nothing to the user.
+    ''' A failed capture or save is shown to the user with the exception's message.
     ''' </summary>
     Public Sub CaptureToFile(ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat)
         Try
@@ -158,7 +158,8 @@ Public Class ScreenCapture
                     fileDialog.FileName = "MyImage"
                 fileDialog.Filter = ("PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf")
                     If fileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                        img.Save(fileDialog.FileName)
+                        ' Saved in the format of the chosen filter (FilterIndex is 1-based).
+                        img.Save(fileDialog.FileName, {ImageFormat.Png, ImageFormat.Jpeg, ImageFormat.Bmp, ImageFormat.Gif, ImageFormat.Tiff, ImageFormat.Wmf, ImageFormat.Emf}(fileDialog.FilterIndex - 1))
                         ' Only this dialog branch records the path in the status bar and the
                         ' recent list.
                         Frm_Main.SB_PathPanel.Text = fileDialog.FileName
@@ -170,6 +171,7 @@ Public Class ScreenCapture
                     If Frm_Main.MITEM_CpyPath.Checked Then My.Computer.Clipboard.SetText(Frm_Main.SB_PathPanel.Text)
                 End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -27,6 +27,7 @@ Public Class WindowHighlighter
             End Using
         End If
         Win32.ReleaseDC(hWnd, desktopPtr)
+        myPen.Dispose()
     End Sub
 
     ''' <summary>
