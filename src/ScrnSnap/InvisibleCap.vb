@@ -44,11 +44,11 @@ Public Class InvisibleCap
     Private Sub FormCap_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Space Then
             ' cancel the capture
-            Me.Close()
+            FinishCap()
         End If
         If e.KeyCode = Keys.Escape Then
             ' cancel the capture
-            Me.Close()
+            FinishCap()
         End If
     End Sub
 
@@ -60,7 +60,7 @@ Public Class InvisibleCap
         mouseDownY = cursorDown.Y
         Debug.Print("MouseDown X: " & mouseDownX & " Y: " & mouseDownY)
         If e.Button = MouseButtons.Right Then
-            Me.Close()
+            FinishCap()
         End If
         isSelecM = True
         'drag
@@ -73,7 +73,7 @@ Public Class InvisibleCap
             cursorMove = Cursor.Position
             ' These are Cursor.Position screen coordinates drawn as client coordinates, so they
             ' match only while the form sits at (0,0).
-            rect = Rectangle.FromLTRB(mouseDownX, mouseDownY, cursorMove.X, cursorMove.Y)
+            rect = Rectangle.FromLTRB(Math.Min(mouseDownX, cursorMove.X), Math.Min(mouseDownY, cursorMove.Y), Math.Max(mouseDownX, cursorMove.X), Math.Max(mouseDownY, cursorMove.Y))
             ' The whole form is repainted so the previous rectangle is erased, not just the new
             ' one.
             Me.Invalidate(New Rectangle(0, 0, Me.Width, Me.Height))
@@ -187,7 +187,8 @@ Public Class InvisibleCap
             e.Graphics.FillRegion(Brushes.LightGray, reg)
 
             ' The crosshair is only drawn before a drag starts. It uses the 1-pixel solid pen from
-            ' Load, which is transparent when the center line option is off.
+            ' Load, which is transparent when the center line option is off or the colour is not
+            ' one of the five listed.
             e.Graphics.DrawLine(pen, lastP.X, 0, lastP.X, Me.Size.Height)
             e.Graphics.DrawLine(pen, 0, lastP.Y, Me.Size.Width, lastP.Y)
         End If
@@ -227,6 +228,8 @@ Public Class InvisibleCap
             ElseIf My.Forms.MyMainForm.mInvi_comboBorderColor.Text = "Black" Then
                 Dim blackBrush As New SolidBrush(Color.Black)
                 pen = New Pen(blackBrush, 1)
+            Else
+                pen = New Pen(Color.Transparent, 1)
             End If
         Else
             pen = New Pen(Color.Transparent, 1)

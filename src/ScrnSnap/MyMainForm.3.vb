@@ -55,7 +55,7 @@ Partial Public Class MyMainForm
             radbtnSaveWebName.Checked = INIRead(Application.StartupPath & AppSetup, "Startup", "radbtnSaveWebName", "False")
             radbtnSaveWebLocal.Checked = INIRead(Application.StartupPath & AppSetup, "Startup", "radbtnSaveWebLocal", "False")
 
-            txtFtpSavePath.Text = INIRead(Application.StartupPath & AppSetup, "Startup", "ftpSavePath_Load ", "")
+            txtFtpSavePath.Text = INIRead(Application.StartupPath & AppSetup, "Startup", "ftpSavePath_unLoad", "")
 
             btnMinToTray.Checked = INIRead(Application.StartupPath & AppSetup, "Startup", "chxMutiToZip", "False")
             chkMinOnStartup.Checked = INIRead(Application.StartupPath & AppSetup, "Startup", "MinOnStartup", "False")
@@ -126,9 +126,9 @@ Partial Public Class MyMainForm
             End If
 
         Else
-            INIWrite(App_Path() & AppSetup, "Startup", "chxKeepOnTop", Me.txtFtpSavePath.Text)
+            INIWrite(App_Path() & AppSetup, "Startup", "chxKeepOnTop", CStr(Me.chxKeepOnTop.Checked))
             INIWrite(App_Path() & AppSetup, "Startup", "nudTimeOutValue", Me.nudTimeOutValue.Value)
-            INIWrite(App_Path() & AppSetup, "Startup", "cmbCustomeUpload", Me.txtFtpPath.Text)
+            INIWrite(App_Path() & AppSetup, "Startup", "cmbCustomeUpload", Me.cmbCustomeUpload.Text)
             ' Only Win32Exception is caught; any other exception from these steps reaches the
             ' caller.
             Try

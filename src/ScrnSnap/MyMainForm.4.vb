@@ -203,11 +203,12 @@ Partial Public Class MyMainForm
 			Dim sr As StreamReader = New StreamReader(request.GetResponse().GetResponseStream())
 			' The URL is the text after the first "<original>" up to the next "<", so a reply
 			' holding "<original>abc</original>" yields "abc". A reply without that tag makes the
-			' index fail, and the Catch below ends the upload with no message.
+			' index fail, and the Catch below shows the error.
 			Dim imageUrl As String = System.Text.RegularExpressions.Regex.Split(sr.ReadToEnd(), "<original>")(1).Split("<")(0)
 			MyImgurImgs.txt_Img_URL.Text = imageUrl
 			MyImgurImgs.ShowDialog()
 		Catch ex As Exception
+			MsgBox(ex.Message, MsgBoxStyle.Critical)
 		End Try
 	End Sub
 	
@@ -229,7 +230,7 @@ Partial Public Class MyMainForm
 				UploadWorker.CancelAsync()
 			Else
 				' Start the asynchronous operation.
-				UploadWorker.RunWorkerAsync()
+				UploadWorker.RunWorkerAsync(Addr_Box.Text)
 				' The tray icon stays visible only while the worker runs. RunWorkerCompleted hides
 				' it again.
 				NotifyIcon.Visible = True
@@ -259,7 +260,7 @@ Partial Public Class MyMainForm
 			
 			' Perform a time-consuming operation.
 			Dim APIKEY As String = "APIKEY"
-			Dim srFile As FileStream = File.OpenRead(Addr_Box.Text)
+			Dim srFile As FileStream = File.OpenRead(CStr(e.Argument))
 			' The buffer is sized to the file and filled by one Read. An empty file gives an empty
 			' array and an empty image field.
 			Dim fileBytes As Byte() = New [Byte](srFile.Length - 1) {}
@@ -280,8 +281,10 @@ Partial Public Class MyMainForm
 			requestWriter.Close()
 			Dim sr As StreamReader = New StreamReader(request.GetResponse().GetResponseStream())
 			' Same parse as the single-dialog upload. URL is only assigned here, and the completed
-			' handler shows whatever it holds.
+			' handler shows whatever it holds unless the upload failed.
 			URL = System.Text.RegularExpressions.Regex.Split(sr.ReadToEnd(), "<original>")(1).Split("<")(0)
+			' The forms and the list belong to the UI thread, so they are changed there.
+			Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub()
 			MyImgurImgs.txt_Img_URL.Text = URL
 			MyPastURLs.lbPastUrls.Items.Add(URL)
 			
@@ -296,17 +299,24 @@ Partial Public Class MyMainForm
                 sw.Close()
             Catch ex As Exception
             End Try
+			End Sub))
             ' Cancellation is only checked after the upload and history write are done, so
             ' CancelAsync cannot stop a request already under way.
             If worker.CancellationPending Then
 				Exit Sub
 			End If
         Catch ex As Exception
+            ' Rethrown so the completed handler gets it in e.Error.
+            Throw
         End Try
     End Sub
 	
 	Private Sub UploadWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
 		NotifyIcon.Visible = False
+		If e.Error IsNot Nothing Then
+			MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+			Exit Sub
+		End If
 		MyImgurImgs.txt_Img_URL.Text = URL
 		MyImgurImgs.ShowDialog()
 	End Sub

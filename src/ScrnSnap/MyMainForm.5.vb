@@ -73,8 +73,12 @@ Partial Public Class MyMainForm
         Dim files As StringCollection = New StringCollection
         files.Add(TextPictureBox1.Text)
         ' Places the single path from the text box on the clipboard as a file list, so pasting in
-        ' a file manager copies that file.
-        Clipboard.SetFileDropList(files)
+        ' a file manager copies that file. An empty path is rejected and its error shown.
+        Try
+            Clipboard.SetFileDropList(files)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub ToggleOption3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -117,6 +121,8 @@ Partial Public Class MyMainForm
                     TextPictureBox1.Text = saveImageFileDlg.FileName
                     mruList.AddItem(TextPictureBox1.Text)
                 End If
+                saveImageFileDlg.Dispose()
+                pasteimage.Dispose()
             Else
                 ' Only reached when the clipboard holds no image; as on failure to open help, no
                 ' message appears unless a language item is checked.

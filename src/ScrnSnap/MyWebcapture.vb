@@ -46,6 +46,7 @@ Public Class MyWebcapture
     Sub DrawWebImage() 'Offset To Bitmap
 
         While True
+            Dim destbmp As Bitmap = Nothing
             Try
                 Dim hzt, wbt As Integer
                 ' The browser is resized to the page's full scroll size so DrawToBitmap captures
@@ -55,7 +56,7 @@ Public Class MyWebcapture
                 WebBrowser1.Size = New System.Drawing.Size(wbt, hzt)
                 ' A zero width or height, as from an empty body, makes the Bitmap constructor
                 ' throw. The Catch below then marks the capture as failed.
-                Dim destbmp As New Bitmap(wbt, hzt)
+                destbmp = New Bitmap(wbt, hzt)
                 WebBrowser1.DrawToBitmap(destbmp, New Rectangle(0, 0, destbmp.Width, destbmp.Height))
 
                 Dim e As System.Collections.IEnumerator = arrayGuidlines.GetEnumerator
@@ -72,6 +73,8 @@ Public Class MyWebcapture
                     ' it a shadow. It sits just above the rectangle's bottom edge.
                     ggg.DrawString(e.Current, New System.Drawing.Font("Ariel", 7, System.Drawing.FontStyle.Regular), New System.Drawing.SolidBrush(Color.FromArgb(200, 0, 0, 0)), 1, Convert.ToInt16(arr(1)) - 7)
                     ggg.DrawString(e.Current, New System.Drawing.Font("Ariel", 7, System.Drawing.FontStyle.Regular), New System.Drawing.SolidBrush(Color.FromArgb(200, 255, 255, 255)), 0, Convert.ToInt16(arr(1)) - 8)
+                    g.Dispose()
+                    ggg.Dispose()
                 End While
 
                 If Not FolderExists(SavePath) Then
@@ -109,8 +112,9 @@ Public Class MyWebcapture
                 ' Both branches set ImageCaptured, so the loop always ends after one pass.
                 ImageCaptured = True
                 ServerReturn = False
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
-
+                If destbmp IsNot Nothing Then destbmp.Dispose()
             End Try
             If ImageCaptured = True Then
                 Exit While
@@ -125,9 +129,9 @@ Public Class MyWebcapture
         If NetworkInterface.GetIsNetworkAvailable() = True Then
             isCaptureEvent = True
             Dim isWebLocation As Integer
-            If textDocumentURL.Text.EndsWith("http://") Then
-            ElseIf textDocumentURL.Text.EndsWith("https://") Then
-            ElseIf textDocumentURL.Text.EndsWith("file://") Then
+            If textDocumentURL.Text.StartsWith("http://") Then
+            ElseIf textDocumentURL.Text.StartsWith("https://") Then
+            ElseIf textDocumentURL.Text.StartsWith("file://") Then
             Else
                 isWebLocation = 0
                 GoTo GotoNoWebLocation
@@ -167,7 +171,7 @@ GotoNoWebLocation:
         End If
     End Sub
 
-    Private Sub MyWebcapture_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub MyWebcapture_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' This removes the handler added in Load before the form's controls are disposed.
         RemoveHandler WebBrowser1.DocumentCompleted, AddressOf WebBrowser1_DocumentCompleted
         Dispose()

@@ -63,14 +63,16 @@ Partial Public Class MyWinCapture
                                 .Filter = "PNG Picture (*.png)|*.png|JPG 24bit Picture (*.jpg)|*.jpg|GIF 256 Color Picture (*.gif)|*.gif|BMP 24bit Bitmap (*.bmp)|*.bmp|TIF 24bit Picture (*.tif)|*.tif|All Files (*.*)|*.*"
                             }
                             If (dialog.ShowDialog = DialogResult.OK) Then
-                                img.Save(dialog.FileName)
+                                ' FilterIndex is 1-based in the filter's order; All Files keeps PNG.
+                                Dim formats() As Imaging.ImageFormat = {Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Png}
+                                img.Save(dialog.FileName, formats(dialog.FilterIndex - 1))
                                 MyMainForm.txtLastFile.Text = dialog.FileName
                                 MyMainForm.mruList.AddItem(MyMainForm.txtLastFile.Text)
                             End If
                             ' This uses txtLastFile, so if the dialog was cancelled it acts on the
                             ' previously saved file.
                             If MyMainForm.chkOpenAfterSave.Checked Then _
-                                Process.Start("notepad.exe", ("""" & MyMainForm.txtLastFile.Text & """"))
+                                Process.Start(MyMainForm.txtLastFile.Text)
 
                             If MyMainForm.chkCopyPath.Checked Then _
                                 My.Computer.Clipboard.SetText(MyMainForm.txtLastFile.Text)
@@ -85,7 +87,7 @@ Partial Public Class MyWinCapture
                                     MyMainForm.UploadWorker.CancelAsync()
                                 Else
                                     '--try to connect to the server
-                                    MyMainForm.UploadWorker.RunWorkerAsync()
+                                    MyMainForm.UploadWorker.RunWorkerAsync(MyMainForm.Addr_Box.Text)
 
                                     '--show a balloon tip here.
                                     MyMainForm.TrayIcon.Visible = True
@@ -112,6 +114,7 @@ Partial Public Class MyWinCapture
                     End If
 
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                 End Try
             Catch ex As Exception
             End Try
@@ -170,7 +173,7 @@ Partial Public Class MyWinCapture
             Else
                 ' The leading token must stay a plain decimal handle followed by a space, because
                 ' SetCapturing parses only that part.
-                Me.TextBox1.Text = String.Format("{0} (0x{0})", ptr.ToInt32.ToString)
+                Me.TextBox1.Text = String.Format("{0} (0x{0:X})", ptr.ToInt32)
                 Me.lastWindow = ptr
                 Dim rc As New Win32.Rect
                 Win32.GetWindowRect(ptr, rc)
@@ -228,7 +231,7 @@ Partial Public Class MyWinCapture
         End If
     End Sub
 
-    Private Sub MyWinCapture_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MyWinCapture_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         If Not MyMainForm.Visible Then
             MyMainForm.Visible = True
         End If

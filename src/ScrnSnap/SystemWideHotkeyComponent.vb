@@ -36,8 +36,8 @@ Namespace ScrnSnap
         Private _hotkeyCombination As System.Windows.Forms.Keys
 
         ''' <summary>
-        ''' Zero means no atom is held yet; RegisterHotKey creates an ID, wait handle and listener
-        ''' only while this is zero.
+        ''' Zero means no atom is held; RegisterHotKey creates an ID, wait handle and listener only
+        ''' while this is zero, and HotkeyWaitCallback then registers no further wait.
         ''' </summary>
         Private _hotkeyOwnerID As Integer
 
@@ -49,7 +49,7 @@ Namespace ScrnSnap
         '/ <summary>
         '/ The handle of the thread on which the runtime hotkey listener event loop runs
         '/ </summary>
-        Private Shared _hotkeyListenerThreadHandle As RegisteredWaitHandle = Nothing
+        Private _hotkeyListenerThreadHandle As RegisteredWaitHandle = Nothing
 
         '/ <summary>
         '/ The fail-safe timeout value expressed in milliseconds
@@ -83,6 +83,12 @@ Namespace ScrnSnap
                 If Not (components Is Nothing) Then
                     components.Dispose()
                 End If
+                ' A zero ID also stops HotkeyWaitCallback from registering another wait.
+                If (Not _hotkeyOwnerID = 0) Then
+                    Kernel32.GlobalDeleteAtom(_hotkeyOwnerID)
+                    _hotkeyOwnerID = 0
+                End If
+                If Not (_hotkeyListenerThreadHandle Is Nothing) Then _hotkeyListenerThreadHandle.Unregister(Nothing)
             End If
             MyBase.Dispose(disposing)
         End Sub
@@ -126,6 +132,8 @@ Namespace ScrnSnap
                 If (Kernel32.GlobalDeleteAtom(_hotkeyOwnerID) > 0) Then
                     Throw New Win32Exception()
                 End If
+                _hotkeyOwnerID = 0
+                If Not (_hotkeyListenerThreadHandle Is Nothing) Then _hotkeyListenerThreadHandle.Unregister(Nothing)
             End If
 
             ' /*Register the hotkey with the system if the existing hotkey was changed
@@ -170,6 +178,12 @@ Namespace ScrnSnap
         '/ <param name="timedOut">Hard-coded value - true /false since this parameter is not supplied to
         '/ the real Win32 API call when hooking into the event wait on behalf of the owning thread.</param>
         Public Sub HotkeyWaitCallback(ByVal state As Object, ByVal timedOut As Boolean)
+            ' Once disposed, no further wait is registered.
+            If _hotkeyOwnerID = 0 Then Exit Sub
+            Dim mousepositionManualEvent As ManualResetEvent = state
+            ' A manual-reset event stays signalled until reset, so without this later waits would
+            ' keep completing at once. It is reset before the next wait is registered.
+            mousepositionManualEvent.Reset()
             '/ What we essentially have here is a hook into the Win32 API 'System Keyboard Event Loop'
             _hotkeyListenerThreadHandle = System.Threading.ThreadPool.RegisterWaitForSingleObject(state,
                 New System.Threading.WaitOrTimerCallback(AddressOf HotkeyWaitCallback),
@@ -178,10 +192,6 @@ Namespace ScrnSnap
                 True)
             ' The re-registered wait times out after 50 ms, so this runs about every 50 ms with
             ' timedOut True; only a signalled wait raises the event.
-            Dim mousepositionManualEvent As ManualResetEvent = state
-            ' A manual-reset event stays signalled until reset, so without this later waits would
-            ' keep completing at once.
-            mousepositionManualEvent.Reset()
             '/ System doesn't wait for a keyboard interrupt
             If Not (timedOut) Then
                 '/ Raise the HotkeyPressed event here
@@ -282,7 +292,7 @@ Namespace ScrnSnap
         '/ <summary>
         '/ A string formatter for the hotkey combo.
         '/ </summary>
-        <DefaultValue("WIN+CTRL+A")>
+        <DefaultValue("None")>
         Public Property HotkeyCombination() As String
             Get
                 ' Round-trips with the setter, e.g. "ALT+CTRL+A" parses back to the same flags and
@@ -299,9 +309,11 @@ Namespace ScrnSnap
                     UseShift = _hotkeyCombination.IndexOf("SHIFT") > -1
                     UseCtrl = _hotkeyCombination.IndexOf("CTRL") > -1
                     UseWin = (_hotkeyCombination.IndexOf("WIN") > -1)
-                    ' Only the last character counts and its code becomes the Keys value, e.g.
-                    ' "CTRL+A" gives 65, Keys.A; an empty string throws here.
-                    HotKeyChar = CType(AscW(_hotkeyCombination(_hotkeyCombination.Length - 1)), System.Windows.Forms.Keys)
+                    ' The text after the last "+" is the key. One character gives its code, e.g.
+                    ' "CTRL+A" gives 65, Keys.A; a longer name is a Keys name, e.g. "CTRL+F5" or
+                    ' "CTRL+D1". An empty string throws here.
+                    Dim keyName As String = _hotkeyCombination.Substring(_hotkeyCombination.LastIndexOf("+"c) + 1)
+                    HotKeyChar = If(keyName.Length = 1, CType(AscW(keyName), System.Windows.Forms.Keys), CType([Enum].Parse(GetType(System.Windows.Forms.Keys), keyName, True), System.Windows.Forms.Keys))
                 End If
             End Set
         End Property

@@ -136,7 +136,8 @@ Namespace ScrnSnap.BrariLio
                         Dim nodeValue As String = node.Attributes(ProjResources.GetString(2434)).Value
 
                         ' Stored paths are turned back into full paths before the existence check.
-                        If Me.StoreRelativePaths = True Then nodeValue = ToAbsPath(nodeValue, False)
+                        ' A path kept whole, as from another drive, is used as it is.
+                        If Me.StoreRelativePaths = True AndAlso Not System.IO.Path.IsPathRooted(nodeValue) Then nodeValue = ToAbsPath(nodeValue, False)
 
                         ' With Validate on, entries whose file no longer exists are dropped.
                         If IsInMruItemsRestricted(nodeValue) Then
@@ -190,7 +191,8 @@ Namespace ScrnSnap.BrariLio
                     Dim t As String = mi.FullPath
 
                     ' The relative form written here is only read back through ToAbsPath(…, False)
-                    ' in Load, so the two branches of ToAbsPath must change together.
+                    ' in Load, so the two branches of ToAbsPath must change together. A path kept
+                    ' whole is read back as it is.
                     If Me.StoreRelativePaths Then t = ToAbsPath(t, True)
 
                     a.Value = t
@@ -205,7 +207,7 @@ Namespace ScrnSnap.BrariLio
                     Dim exc As New MruException
 
                     exc.ErrorType = MruException.MruErrorType.NoSave
-                    exc.innerException = ex.Message & ProjResources.GetString(2804) & ex.InnerException.ToString()
+                    exc.innerException = ex.Message & ProjResources.GetString(2804) & Convert.ToString(ex.InnerException)
                     exc.message = ProjResources.GetString(2810)
 
                     RaiseEvent MruError(exc)
@@ -231,8 +233,8 @@ Namespace ScrnSnap.BrariLio
 
         Public Sub showFullList()
 
-            ' Form and list box are recreated on each call. The buttons and tooltip are reused,
-            ' and adding a control to the new form takes it off the old one.
+            ' Form and list box are recreated on each call and disposed when the dialog closes.
+            ' The buttons and tooltip are reused.
             _frm = New Form()
             _listbox = New ListBox()
 
@@ -303,7 +305,9 @@ Namespace ScrnSnap.BrariLio
 
                 Dim indentifier As Integer = mruItems.IndexOf(mi) + 1
                 Dim s As String = indentifier.ToString + ProjResources.GetString(3060) + mi.Name
-                Dim w As Integer = _frm.CreateGraphics.MeasureString(s, _listbox.Font).Width
+                Dim g As Graphics = _frm.CreateGraphics
+                Dim w As Integer = g.MeasureString(s, _listbox.Font).Width
+                g.Dispose()
 
                 If w > maxLen Then maxLen = w
 
@@ -333,12 +337,18 @@ Namespace ScrnSnap.BrariLio
 
 
             _frm.ShowDialog(m_owner)
+            ' A closed modal dialog is not disposed by Close. The reused buttons are taken off
+            ' first so they are not disposed with it.
+            _frm.Controls.Remove(_btnClear)
+            _frm.Controls.Remove(_btnOpen)
+            _frm.Dispose()
 
         End Sub
 
         ''' <summary>
-        ''' With combineWithDir True, writes filePath relative to the program folder. If the first
-        ''' segments differ, as with another drive, it returns an empty string.
+        ''' With combineWithDir True, writes filePath relative to the folder that the False branch
+        ''' resolves against. If the first segments differ, as with another drive, it returns the
+        ''' path unchanged.
         ''' </summary>
         Private Function ToAbsPath(ByVal rel As String, Optional ByVal combineWithDir As Boolean = True) As String
 
@@ -349,10 +359,11 @@ Namespace ScrnSnap.BrariLio
             If combineWithDir = True Then
 
                 Dim relArr() As String = rel.Split("\"c)
-                Dim baseArr() As String = baseDir.Split("\"c)
+                ' Relative to the folder the Else branch resolves against, so the two round-trip.
+                Dim baseArr() As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(baseDir, ProjResources.GetString(3132) & ".")).Split("\"c)
 
                 If relArr(0) <> baseArr(0) Then
-                    Return abs
+                    Return rel
                 End If
 
                 Dim i As Integer
@@ -364,9 +375,9 @@ Namespace ScrnSnap.BrariLio
                 Next
                 Dim j As Integer
 
-                ' Writes one "..\" fewer than the number of unmatched base folders. Example: base
-                ' C:\App\Bin and file C:\App\Docs\a.txt give i = 2, no "..\", and "Docs\a.txt".
-                For j = 1 To baseArr.Length - (i + 1)
+                ' Writes one "..\" for each unmatched base folder. Example: base C:\App\Bin and
+                ' file C:\App\Docs\a.txt give i = 2, one "..\", and "..\Docs\a.txt".
+                For j = 1 To baseArr.Length - i
                     abs += "..\"
                 Next
                 abs += String.Join("\", relArr, i, relArr.Length - i)
