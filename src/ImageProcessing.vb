@@ -17,6 +17,8 @@ Public Class ImageProcessing
         Dim maxPixelcount As Integer = 50000
 
         Dim pixelList As New Queue(maxPixelcount)
+        ' Counts on a copy, so the caller's bitmap is neither painted nor disposed.
+        bm = New Bitmap(bm)
         ' Every pixel is compared with the seed colour read once here, not with its neighbour. x
         ' and y must lie inside bm, since GetPixel rejects points outside.
         Dim centerColor As Color = bm.GetPixel(x, y)
@@ -65,8 +67,7 @@ Public Class ImageProcessing
             End If
 
         End While
-        ' bm is disposed here, so the caller's bitmap cannot be used after this call, and the
-        ' Violet marks painted below go with it.
+        ' Only the copy is disposed here, and the Violet marks painted above go with it.
         bm.Dispose()
         Return pixelCount
     End Function
@@ -102,16 +103,16 @@ Public Class ImageProcessing
                 Dim count As Integer
                 cor = 0
                 count = 0
-                ' The loops run from -half up to half - 1, so the window is one pixel short on the
-                ' right and bottom. With PW = 5, half is 2 and px takes -2, -1, 0 and 1.
+                ' The loops run from -half to half. With PW = 5, half is 2 and px takes -2 to 2; an
+                ' even width uses one column less than the pattern has.
                 Dim px As Integer = -(PW - 1) \ 2
-                While px < (PW - 1) \ 2
+                While px <= (PW - 1) \ 2
                     Dim py As Integer = -(PH - 1) \ 2
-                    While py < (PH - 1) \ 2
+                    While py <= (PH - 1) \ 2
 
                         ' Positions where the half-window would leave bm get no terms and keep 0,
                         ' so a border strip of the result is zero.
-                        If (iimw >= 0) And (iipw <= W) And (ijmh >= 0) And (ijph <= H) Then
+                        If (iimw >= 0) And (iipw < W) And (ijmh >= 0) And (ijph < H) Then
                             Dim bp, c1 As Integer
                             ' The grey value is the integer mean of R, G and B, e.g. (200 + 100 +
                             ' 51) \ 3 = 117.

@@ -246,12 +246,17 @@ Public Class LibraryTests
     ' ---- 6. ImageProcessing ----
 
     <Fact>
-    Public Sub ImageProcessingCountsRegionAndFindsProbe()
+    Public Sub ImageProcessingCountsRegionCorrelatesAndFindsProbe()
         Dim bm = Filled(30, 20, Color.White)
         Using g = Graphics.FromImage(bm)
             g.FillRectangle(Brushes.Blue, 0, 0, 12, 20)
         End Using
         Assert.Equal(240L, ImageProcessing.RegionPixelCount(bm, 3, 3, 10))
+        ' The caller's bitmap stays usable and keeps its colours.
+        Assert.Equal(Color.Blue.ToArgb(), bm.GetPixel(3, 3).ToArgb())
+        ' A one-pixel pattern weighs each pixel alone: grey 30 times grey 2 everywhere.
+        Dim corr = ImageProcessing.ImgCorrelation(Filled(3, 2, Color.FromArgb(30, 30, 30)), Filled(1, 1, Color.FromArgb(2, 2, 2)))
+        Assert.All(corr.Cast(Of Integer)(), Sub(c) Assert.Equal(60, c))
 
         Dim pic = Filled(60, 40, Color.Gray)
         Using g = Graphics.FromImage(pic)
