@@ -142,6 +142,17 @@ Public Class LibraryTests
                 AssertColor(Lows(cmap), bm.GetPixel(526, 20))
                 AssertColor(Highs(cmap), bm.GetPixel(526, 275))
             Next
+            ' The legend is in millimetres: with a maximum of 0.0355 m the label at 128 reads 17.75.
+            Using label = Filled(560, 320, Bg), g = Graphics.FromImage(label)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                g.DrawString((17.75).ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(Color.FromArgb(255, 191, 255)), 536, 145)
+                Dim shown = Chart(ow)
+                For x = 536 To 559
+                    For y = 145 To 170
+                        Assert.Equal(label.GetPixel(x, y).ToArgb(), shown.GetPixel(x, y).ToArgb())
+                    Next
+                Next
+            End Using
             Dim ex = Assert.Throws(Of Exception)(Sub() ow.DrawChart(Bg, 4, val))
             Assert.Equal("Invalid colormap is selected", ex.Message)
         End Using

@@ -227,9 +227,9 @@ Public Class OutputWindow
             g2.DrawLine(New Pen(New SolidBrush(getColor(i, cmap)), 1), Me.Size.Width - 45, 20 + i, Me.Size.Width - 55, 20 + i)
         Next
         For ii As Integer = 0 To 256 Step 32
-            ' Labels every 32 steps, from 0 at the top to maxColor * 100 at the bottom; with
-            ' maxColor 0.05 the label at 128 reads 5.00.
-            Dim tmp As Double = (ii / 256) * maxColor * 100
+            ' Labels every 32 steps in millimetres, from 0 at the top to maxColor * 1000 at the
+            ' bottom (calThick gives metres); with maxColor 0.05 the label at 128 reads 25.00.
+            Dim tmp As Double = (ii / 256) * maxColor * 1000
             g.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
             g2.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
         Next
@@ -312,7 +312,7 @@ Public Class OutputWindow
             g.DrawLine(New Pen(New SolidBrush(getColor(i, cmap)), 1), Me.Size.Width - 45, 20 + i, Me.Size.Width - 55, 20 + i)
         Next
         For ii As Integer = 0 To 256 Step 32
-            Dim tmp As Double = (ii / 256) * maxColor * 100
+            Dim tmp As Double = (ii / 256) * maxColor * 1000
             g.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
         Next
         g.DrawString("[mm]", New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 55, 281)
