@@ -95,7 +95,9 @@ Public Class Oscilloscope
     ''' </summary>
     Public Sub Init()
       'Option:Reset Device,Perform Id Query
-      WScope_Digitizer = New niScope("VAL_PXI_STAR", True, False) 
+      ' "Dev1" is the name the device configuration gives the first device; Init(resource_name)
+      ' opens any other.
+      WScope_Digitizer = New niScope("Dev1", True, False) 
     End Sub    'Init ------
     
       
@@ -118,7 +120,7 @@ Public Class Oscilloscope
       'Configure [Channel]
       'Configure [Trig]
       
-      WScope_Digitizer.ConfigureChannel( "0", range, offset, niScopeConstants.Dc, 1.0, true )
+      WScope_Digitizer.ConfigureChannel( CConst_ChanPhysParm, range, offset, niScopeConstants.Dc, 1.0, true )
    
       WScope_Digitizer.ConfigureAcquisitionType( niScopeConstants.Normal )
       ' Triggers on channel "0" on a falling edge at trig_level volts.
@@ -167,7 +169,7 @@ Public Class Oscilloscope
       ' ReadMeasurement fills one result per channel, and only one channel is named here.
       results = new double(0) {}
       
-      WScope_Digitizer.ReadMeasurement(Convert.ToString(chan), 0.0, niScopeConstants.Frequency, results)	
+      WScope_Digitizer.ReadMeasurement(Convert.ToString(chan), 5.0, niScopeConstants.Frequency, results)	
       Return results(0)
     End Function
 
@@ -243,9 +245,9 @@ Public Class Oscilloscope
       'データ取得前に測定開始
       WScope_Digitizer.InitiateAcquisition()
       ' wavForm and info are sized for two records of numOfSamples each. The second half is read
-      ' as channel 1 below.
+      ' as channel 1 below. The fetch waits up to 5 s for the trigger and the record.
       wavForm = new sbyte(numOfSamples*2-1) {}
-      WScope_Digitizer.FetchBinary8( "0", 0.0, numOfSamples, wavForm, info)       
+      WScope_Digitizer.FetchBinary8( CConst_ChanPhysParm, 5.0, numOfSamples, wavForm, info)       
       'データ取得
       for index as Integer = 0 to numOfSamples-1
 
@@ -365,6 +367,7 @@ Public Class Oscilloscope
         End If
       end if
             
+      scopeDraw.Dispose()
       ScopeDisplay.Image = OscilloWindow
       
       drawTimer.Enabled = true
