@@ -31,19 +31,22 @@ Public Class MaterialSpd
         Dim Temp As String
         Dim tempdb As Double
 
-          Line=FileForRead.ReadLine()
+        Try
+            Line=FileForRead.ReadLine()
 
-        ' Stops at the first empty line. It also stops at end of file, because Nothing compares
-        ' equal to "".
-        While (Line <> "")
-            ' Each line is name=value. A line without "=" throws on ValueEntry(1).
-            ValueEntry = Line.Split("="c)
-            Mat_Sonic_Table_Name(Counter) = ValueEntry(0)
-            Mat_Sonic_Table_Value(Counter) = Convert.ToDouble(ValueEntry(1))
-            Counter += 1
-            Line = FileForRead.ReadLine()
-        End While
-        FileForRead.Close()
+            ' Stops at the first empty line. It also stops at end of file, because Nothing compares
+            ' equal to "".
+            While (Line <> "")
+                ' Each line is name=value. A line without "=" throws on ValueEntry(1).
+                ValueEntry = Line.Split("="c)
+                Mat_Sonic_Table_Name(Counter) = ValueEntry(0)
+                Mat_Sonic_Table_Value(Counter) = Convert.ToDouble(ValueEntry(1))
+                Counter += 1
+                Line = FileForRead.ReadLine()
+            End While
+        Finally
+            FileForRead.Close()
+        End Try
         For i = 0 To Counter - 2 'ソートのメイン文です。何をやっているかは、アルゴリズムの本でも見てください。
             For j = i + 1 To Counter - 1
                 ' Exchange sort on the first character only. Names with the same initial keep no
