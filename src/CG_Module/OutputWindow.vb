@@ -133,21 +133,26 @@ Public Class OutputWindow
     Public Sub DrawChart(ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,))
         Dim g1 As Graphics = PicImage.CreateGraphics()
         ' Draws to the screen and to BufferBitmap at once; the bitmap is assigned to
-        ' PicImage.Image so the chart survives repaints.
+        ' PicImage.Image so the chart survives repaints; the one it replaces is disposed.
+        Dim old As Bitmap = BufferBitmap
         BufferBitmap = New Bitmap(PicImage.Size.Width, PicImage.Size.Height)
         Dim g2 As Graphics = Graphics.FromImage(BufferBitmap)
         DrawChartCore(g1, g2, bg, cmap, val)
         g1.Dispose()
         g2.Dispose()
+        If old IsNot Nothing Then old.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 
     Public Sub DrawChart(ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,), ByVal pt As Point, ByVal top As Boolean)
-        ' Draws to the bitmap only; PicImage shows it once DrawChartCore assigns it.
+        ' Draws to the bitmap only; PicImage shows it once DrawChartCore assigns it, and the
+        ' previous one is disposed.
+        Dim old As Bitmap = BufferBitmap
         BufferBitmap = New Bitmap(PicImage.Size.Width, PicImage.Size.Height)
         Dim g As Graphics = Graphics.FromImage(BufferBitmap)
         DrawChartCore(g, bg, cmap, val, pt, top)
         g.Dispose()
+        If old IsNot Nothing Then old.Dispose()
     End Sub
 
     Private Sub DrawChartCore(ByRef g As Graphics, ByRef g2 As Graphics, ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,))
