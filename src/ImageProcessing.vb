@@ -635,14 +635,14 @@ Public Class ImageProcessing
         Ycount2 = 0
         PCount2 = 0
 
-        'only pixel in a 72 pixel window are used for computation 
+        'only pixel in a grid pixel window are used for computation 
         For pp As Integer = 0 To p - 1
-            ' The bounds are strict, so the window spans 71 pixels. With Xcount = 100, x from 65
-            ' to 135 is kept.
-            If XArr(pp) > Xcount - 36 Then
-                If XArr(pp) < Xcount - 36 + 72 Then
-                    If YArr(pp) > Ycount - 36 Then
-                        If YArr(pp) < Ycount - 36 + 72 Then
+            ' The bounds are strict, so the window spans grid - 1 pixels. With grid = 72 and
+            ' Xcount = 100, x from 65 to 135 is kept.
+            If XArr(pp) > Xcount - grid \ 2 Then
+                If XArr(pp) < Xcount - grid \ 2 + grid Then
+                    If YArr(pp) > Ycount - grid \ 2 Then
+                        If YArr(pp) < Ycount - grid \ 2 + grid Then
                             'draw updated probe
                             bm.SetPixel(XArr(pp), YArr(pp), Color.Yellow)
 
@@ -740,12 +740,12 @@ Public Class ImageProcessing
         Ycount2 = 0
         PCount2 = 0
 
-        'only pixel in a 72 pixel window are used for computation 
+        'only pixel in a grid pixel window are used for computation 
         For pp As Integer = 0 To p - 1
-            If XArr(pp) > Xcount - 36 Then
-                If XArr(pp) < Xcount - 36 + 72 Then
-                    If YArr(pp) > Ycount - 36 Then
-                        If YArr(pp) < Ycount - 36 + 72 Then
+            If XArr(pp) > Xcount - grid \ 2 Then
+                If XArr(pp) < Xcount - grid \ 2 + grid Then
+                    If YArr(pp) > Ycount - grid \ 2 Then
+                        If YArr(pp) < Ycount - grid \ 2 + grid Then
                             Xcount2 += XArr(pp)
                             Ycount2 += YArr(pp)
                             PCount2 += 1
