@@ -57,7 +57,7 @@ Public Class GridObj
 
                     ' Drawn at quarter scale, e.g. gridSize 16 fills a 4-pixel square at (4*j,
                     ' 4*i).
-                    g.FillRectangle(New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent50, Color.Black), (Me.gridSize \ 4) * j, (Me.gridSize \ 4) * i, Me.gridSize \ 4, Me.gridSize \ 4)
+                    g.FillRectangle(New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent50, clr), (Me.gridSize \ 4) * j, (Me.gridSize \ 4) * i, Me.gridSize \ 4, Me.gridSize \ 4)
                 End If
             Next
         Next
