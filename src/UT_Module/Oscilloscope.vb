@@ -95,9 +95,7 @@ Public Class Oscilloscope
     ''' </summary>
     Public Sub Init()
       'Option:Reset Device,Perform Id Query
-      ' "Dev1" is the name the device configuration gives the first device; Init(resource_name)
-      ' opens any other.
-      WScope_Digitizer = New niScope("Dev1", True, False) 
+      WScope_Digitizer = New niScope("VAL_PXI_STAR", True, False) 
     End Sub    'Init ------
     
       
