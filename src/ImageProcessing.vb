@@ -17,6 +17,8 @@ Public Class ImageProcessing
         Dim maxPixelcount As Integer = 50000
 
         Dim pixelList As New Queue(maxPixelcount)
+        ' Counts on a copy, so the caller's bitmap is neither painted nor disposed.
+        bm = New Bitmap(bm)
         ' Every pixel is compared with the seed colour read once here, not with its neighbour. x
         ' and y must lie inside bm, since GetPixel rejects points outside.
         Dim centerColor As Color = bm.GetPixel(x, y)
@@ -65,8 +67,7 @@ Public Class ImageProcessing
             End If
 
         End While
-        ' bm is disposed here, so the caller's bitmap cannot be used after this call, and the
-        ' Violet marks painted below go with it.
+        ' Only the copy is disposed here, and the Violet marks painted above go with it.
         bm.Dispose()
         Return pixelCount
     End Function
@@ -102,16 +103,16 @@ Public Class ImageProcessing
                 Dim count As Integer
                 cor = 0
                 count = 0
-                ' The loops run from -half up to half - 1, so the window is one pixel short on the
-                ' right and bottom. With PW = 5, half is 2 and px takes -2, -1, 0 and 1.
+                ' The loops run from -half to half. With PW = 5, half is 2 and px takes -2 to 2; an
+                ' even width uses one column less than the pattern has.
                 Dim px As Integer = -(PW - 1) \ 2
-                While px < (PW - 1) \ 2
+                While px <= (PW - 1) \ 2
                     Dim py As Integer = -(PH - 1) \ 2
-                    While py < (PH - 1) \ 2
+                    While py <= (PH - 1) \ 2
 
                         ' Positions where the half-window would leave bm get no terms and keep 0,
                         ' so a border strip of the result is zero.
-                        If (iimw >= 0) And (iipw <= W) And (ijmh >= 0) And (ijph <= H) Then
+                        If (iimw >= 0) And (iipw < W) And (ijmh >= 0) And (ijph < H) Then
                             Dim bp, c1 As Integer
                             ' The grey value is the integer mean of R, G and B, e.g. (200 + 100 +
                             ' 51) \ 3 = 117.
@@ -634,14 +635,14 @@ Public Class ImageProcessing
         Ycount2 = 0
         PCount2 = 0
 
-        'only pixel in a 72 pixel window are used for computation 
+        'only pixel in a grid pixel window are used for computation 
         For pp As Integer = 0 To p - 1
-            ' The bounds are strict, so the window spans 71 pixels. With Xcount = 100, x from 65
-            ' to 135 is kept.
-            If XArr(pp) > Xcount - 36 Then
-                If XArr(pp) < Xcount - 36 + 72 Then
-                    If YArr(pp) > Ycount - 36 Then
-                        If YArr(pp) < Ycount - 36 + 72 Then
+            ' The bounds are strict, so the window spans grid - 1 pixels. With grid = 72 and
+            ' Xcount = 100, x from 65 to 135 is kept.
+            If XArr(pp) > Xcount - grid \ 2 Then
+                If XArr(pp) < Xcount - grid \ 2 + grid Then
+                    If YArr(pp) > Ycount - grid \ 2 Then
+                        If YArr(pp) < Ycount - grid \ 2 + grid Then
                             'draw updated probe
                             bm.SetPixel(XArr(pp), YArr(pp), Color.Yellow)
 
@@ -739,12 +740,12 @@ Public Class ImageProcessing
         Ycount2 = 0
         PCount2 = 0
 
-        'only pixel in a 72 pixel window are used for computation 
+        'only pixel in a grid pixel window are used for computation 
         For pp As Integer = 0 To p - 1
-            If XArr(pp) > Xcount - 36 Then
-                If XArr(pp) < Xcount - 36 + 72 Then
-                    If YArr(pp) > Ycount - 36 Then
-                        If YArr(pp) < Ycount - 36 + 72 Then
+            If XArr(pp) > Xcount - grid \ 2 Then
+                If XArr(pp) < Xcount - grid \ 2 + grid Then
+                    If YArr(pp) > Ycount - grid \ 2 Then
+                        If YArr(pp) < Ycount - grid \ 2 + grid Then
                             Xcount2 += XArr(pp)
                             Ycount2 += YArr(pp)
                             PCount2 += 1

@@ -142,6 +142,17 @@ Public Class LibraryTests
                 AssertColor(Lows(cmap), bm.GetPixel(526, 20))
                 AssertColor(Highs(cmap), bm.GetPixel(526, 275))
             Next
+            ' The legend is in millimetres: with a maximum of 0.0355 m the label at 128 reads 17.75.
+            Using label = Filled(560, 320, Bg), g = Graphics.FromImage(label)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                g.DrawString((17.75).ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(Color.FromArgb(255, 191, 255)), 536, 145)
+                Dim shown = Chart(ow)
+                For x = 536 To 559
+                    For y = 145 To 170
+                        Assert.Equal(label.GetPixel(x, y).ToArgb(), shown.GetPixel(x, y).ToArgb())
+                    Next
+                Next
+            End Using
             Dim ex = Assert.Throws(Of Exception)(Sub() ow.DrawChart(Bg, 4, val))
             Assert.Equal("Invalid colormap is selected", ex.Message)
         End Using
@@ -246,12 +257,17 @@ Public Class LibraryTests
     ' ---- 6. ImageProcessing ----
 
     <Fact>
-    Public Sub ImageProcessingCountsRegionAndFindsProbe()
+    Public Sub ImageProcessingCountsRegionCorrelatesAndFindsProbe()
         Dim bm = Filled(30, 20, Color.White)
         Using g = Graphics.FromImage(bm)
             g.FillRectangle(Brushes.Blue, 0, 0, 12, 20)
         End Using
         Assert.Equal(240L, ImageProcessing.RegionPixelCount(bm, 3, 3, 10))
+        ' The caller's bitmap stays usable and keeps its colours.
+        Assert.Equal(Color.Blue.ToArgb(), bm.GetPixel(3, 3).ToArgb())
+        ' A one-pixel pattern weighs each pixel alone: grey 30 times grey 2 everywhere.
+        Dim corr = ImageProcessing.ImgCorrelation(Filled(3, 2, Color.FromArgb(30, 30, 30)), Filled(1, 1, Color.FromArgb(2, 2, 2)))
+        Assert.All(corr.Cast(Of Integer)(), Sub(c) Assert.Equal(60, c))
 
         Dim pic = Filled(60, 40, Color.Gray)
         Using g = Graphics.FromImage(pic)

@@ -133,21 +133,26 @@ Public Class OutputWindow
     Public Sub DrawChart(ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,))
         Dim g1 As Graphics = PicImage.CreateGraphics()
         ' Draws to the screen and to BufferBitmap at once; the bitmap is assigned to
-        ' PicImage.Image so the chart survives repaints.
+        ' PicImage.Image so the chart survives repaints; the one it replaces is disposed.
+        Dim old As Bitmap = BufferBitmap
         BufferBitmap = New Bitmap(PicImage.Size.Width, PicImage.Size.Height)
         Dim g2 As Graphics = Graphics.FromImage(BufferBitmap)
         DrawChartCore(g1, g2, bg, cmap, val)
         g1.Dispose()
         g2.Dispose()
+        If old IsNot Nothing Then old.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 
     Public Sub DrawChart(ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,), ByVal pt As Point, ByVal top As Boolean)
-        ' Draws to the bitmap only; PicImage shows it once DrawChartCore assigns it.
+        ' Draws to the bitmap only; PicImage shows it once DrawChartCore assigns it, and the
+        ' previous one is disposed.
+        Dim old As Bitmap = BufferBitmap
         BufferBitmap = New Bitmap(PicImage.Size.Width, PicImage.Size.Height)
         Dim g As Graphics = Graphics.FromImage(BufferBitmap)
         DrawChartCore(g, bg, cmap, val, pt, top)
         g.Dispose()
+        If old IsNot Nothing Then old.Dispose()
     End Sub
 
     Private Sub DrawChartCore(ByRef g As Graphics, ByRef g2 As Graphics, ByVal bg As Color, ByVal cmap As Integer, ByVal val As Double(,))
@@ -227,9 +232,9 @@ Public Class OutputWindow
             g2.DrawLine(New Pen(New SolidBrush(getColor(i, cmap)), 1), Me.Size.Width - 45, 20 + i, Me.Size.Width - 55, 20 + i)
         Next
         For ii As Integer = 0 To 256 Step 32
-            ' Labels every 32 steps, from 0 at the top to maxColor * 100 at the bottom; with
-            ' maxColor 0.05 the label at 128 reads 5.00.
-            Dim tmp As Double = (ii / 256) * maxColor * 100
+            ' Labels every 32 steps in millimetres, from 0 at the top to maxColor * 1000 at the
+            ' bottom (calThick gives metres); with maxColor 0.05 the label at 128 reads 25.00.
+            Dim tmp As Double = (ii / 256) * maxColor * 1000
             g.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
             g2.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
         Next
@@ -312,7 +317,7 @@ Public Class OutputWindow
             g.DrawLine(New Pen(New SolidBrush(getColor(i, cmap)), 1), Me.Size.Width - 45, 20 + i, Me.Size.Width - 55, 20 + i)
         Next
         For ii As Integer = 0 To 256 Step 32
-            Dim tmp As Double = (ii / 256) * maxColor * 100
+            Dim tmp As Double = (ii / 256) * maxColor * 1000
             g.DrawString(tmp.ToString("F2"), New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 40, 17 + ii)
         Next
         g.DrawString("[mm]", New Font("Century Gothic", 6), New SolidBrush(invertColor(bg)), Me.Size.Width - 55, 281)
