@@ -235,7 +235,7 @@ Partial Public Class Frm_Main
                 Save_SaveClipboardImage.FileName = "MyImage"
                 Save_SaveClipboardImage.Filter = "PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf"
                 If Save_SaveClipboardImage.ShowDialog() = DialogResult.OK Then
-                    img_ClipboardImageSaver.Save(Save_SaveClipboardImage.FileName, {Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Wmf, Imaging.ImageFormat.Emf}(Save_SaveClipboardImage.FilterIndex - 1))
+                    img_ClipboardImageSaver.Save(Save_SaveClipboardImage.FileName, ScreenCapture.FilterFormat(Save_SaveClipboardImage.FilterIndex))
                     SB_PathPanel.Text = Save_SaveClipboardImage.FileName
                     _MRU.AddItem(SB_PathPanel.Text)
                 End If

@@ -196,8 +196,8 @@ Public Class Frm_WinCap
                             SaveFile.Filter = "PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf"
                             If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
-                                ' Saved in the format of the chosen filter (FilterIndex is 1-based).
-                                bmp.Save(SaveFile.FileName, {Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Tiff, Imaging.ImageFormat.Wmf, Imaging.ImageFormat.Emf}(SaveFile.FilterIndex - 1))
+                                ' Saved in the format of the chosen filter.
+                                bmp.Save(SaveFile.FileName, ScreenCapture.FilterFormat(SaveFile.FilterIndex))
 
                                 ' Set the path of the newly saved image
                                 Frm_Main.SB_PathPanel.Text = SaveFile.FileName

@@ -66,13 +66,10 @@ TRYNEXTFILE1:
                 ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
-                ' A taken name, tried again below, does not go into the recent list.
-                If Not IO.File.Exists(ActiveFileName) Then Frm_Main._MRU.AddItem(ActiveFileName)
             Else
                 ActiveFileName = Frm_Main.TB_FilePath.Text & IO.Path.DirectorySeparatorChar & Frm_Main.TB_FileName.Text
                 ActiveFileName &= Format(Scrnshot_Number, "0")
                 ActiveFileName = ActiveFileName & "." & FileName_Subfix
-                If Not IO.File.Exists(ActiveFileName) Then Frm_Main._MRU.AddItem(ActiveFileName)
             End If
 
             ' Errors from the sound, status text or clipboard are swallowed so they never stop a
@@ -88,6 +85,8 @@ TRYNEXTFILE1:
             ' If the name is taken, the next number is tried, so an existing file is never reused.
             If IO.File.Exists(ActiveFileName) Then GoTo TRYNEXTFILE1
 
+            ' Only the name returned goes into the recent list, not the taken ones skipped above.
+            Frm_Main._MRU.AddItem(ActiveFileName)
             Return ActiveFileName
 
         Else

@@ -99,6 +99,14 @@ Public Class ScreenCapture
         Return img
     End Function
 
+    ''' <summary>
+    ''' The format of a save dialog's FilterIndex (1-based) in the program's filter order: PNG,
+    ''' JPEG, BMP, GIF, TIFF, WMF, EMF.
+    ''' </summary>
+    Public Shared Function FilterFormat(ByVal filterIndex As Integer) As ImageFormat
+        Return {ImageFormat.Png, ImageFormat.Jpeg, ImageFormat.Bmp, ImageFormat.Gif, ImageFormat.Tiff, ImageFormat.Wmf, ImageFormat.Emf}(filterIndex - 1)
+    End Function
+
     Public Sub CaptureWindowToFile(ByVal handle As IntPtr, ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat)
         Dim img As Image = CaptureWindow(handle)
         img.Save(filename, format)
@@ -158,8 +166,8 @@ Public Class ScreenCapture
                     fileDialog.FileName = "MyImage"
                 fileDialog.Filter = ("PNG File (*.png)|*.png|JPEG File (*.jpg)|*.jpg|BMP File (*.bmp)|*.bmp|GIF File (*.gif)|*.gif|TIFF File (*.tif)|*.tif|WMF File (*.wmf)|*.wmf|EMF File (*.emf)|*.emf")
                     If fileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                        ' Saved in the format of the chosen filter (FilterIndex is 1-based).
-                        img.Save(fileDialog.FileName, {ImageFormat.Png, ImageFormat.Jpeg, ImageFormat.Bmp, ImageFormat.Gif, ImageFormat.Tiff, ImageFormat.Wmf, ImageFormat.Emf}(fileDialog.FilterIndex - 1))
+                        ' Saved in the format of the chosen filter.
+                        img.Save(fileDialog.FileName, FilterFormat(fileDialog.FilterIndex))
                         ' Only this dialog branch records the path in the status bar and the
                         ' recent list.
                         Frm_Main.SB_PathPanel.Text = fileDialog.FileName
