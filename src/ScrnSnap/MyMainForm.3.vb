@@ -127,6 +127,7 @@ Partial Public Class MyMainForm
 
         Else
             INIWrite(App_Path() & AppSetup, "Startup", "chxKeepOnTop", CStr(Me.chxKeepOnTop.Checked))
+            INIWrite(App_Path() & AppSetup, "Startup", "ftpSavePath_unLoad", Me.txtFtpSavePath.Text)
             INIWrite(App_Path() & AppSetup, "Startup", "nudTimeOutValue", Me.nudTimeOutValue.Value)
             INIWrite(App_Path() & AppSetup, "Startup", "cmbCustomeUpload", Me.cmbCustomeUpload.Text)
             ' Only Win32Exception is caught; any other exception from these steps reaches the
