@@ -26,7 +26,7 @@ Public Class Frm_About
     End Sub
 
 
-    Private Sub MyAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_About_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Language
         If Frm_Main.MITEM_English.Checked = True Then
             GlobalVar.UILang = "en"

@@ -48,7 +48,7 @@ Public Class Frm_InvisibleCap
     ''' <summary>
     ''' The pen colour comes from the main form's colour list and its width from the width box.
     ''' </summary>
-    Private Sub InvisibleCap_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_InvisibleCap_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Frm_Main.CMB_ColorList.Text = "Green" Then
             Dim mygreenbrush As New SolidBrush(Color.Green)
             _P = New Pen(mygreenbrush, 1)
@@ -80,7 +80,7 @@ Public Class Frm_InvisibleCap
         Me.Activate()
     End Sub
 
-    Private Sub InvisibleCap_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Frm_InvisibleCap_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Space Then
             Me.Dispose()
         End If
@@ -105,7 +105,7 @@ Public Class Frm_InvisibleCap
     ''' Client points drive the drawn selection, while the screen point in _X/_Y feeds _DrawRect for
     ''' the capture. Other buttons cancel.
     ''' </summary>
-    Private Sub InvisibleCap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub Frm_InvisibleCap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             CapStarted = True
             _isDrawing = True
@@ -126,7 +126,7 @@ Public Class Frm_InvisibleCap
         End If
     End Sub
 
-    Private Sub InvisibleCap_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub Frm_InvisibleCap_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Dim Pt As New Point
 
         If CapStarted Then
@@ -142,7 +142,7 @@ Public Class Frm_InvisibleCap
         Me.Invalidate()
     End Sub
 
-    Private Sub InvisibleCap_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub Frm_InvisibleCap_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         CapStarted = False
         ' Runs before Cap_Screen, so the overlay is already hidden when the screen is taken.
         Me.FinishCap()
@@ -167,7 +167,7 @@ Public Class Frm_InvisibleCap
         Me.Close()
     End Sub
 
-    Private Sub InvisibleCap_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub Frm_InvisibleCap_Paint(ByVal sender As Object, ByVal e As Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         _isDrawing = True
         ' Xor cuts the selection out of the dark fill. The hole shows BackColor, which equals

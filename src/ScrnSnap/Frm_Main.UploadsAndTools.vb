@@ -267,7 +267,7 @@ Partial Public Class Frm_Main
         End If
     End Sub
 
-    Private Sub MenuItem65_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MITEM_Thanks.Click
+    Private Sub MITEM_Thanks_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MITEM_Thanks.Click
         Frm_Thanks.ShowDialog()
     End Sub
 

@@ -174,7 +174,7 @@ Public Class Frm_WebCap
     ''' <summary>
     ''' If no language item is checked, the designer's English labels remain.
     ''' </summary>
-    Private Sub MyWebcapture_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Frm_WebCap_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Frm_Main.MITEM_English.Checked = True Then
             UILang = "en"
             SetUICulture()
@@ -210,7 +210,7 @@ Public Class Frm_WebCap
     ''' <summary>
     ''' Disposed once closed, so the next Web Capture builds the form anew.
     ''' </summary>
-    Private Sub MyWebcapture_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Frm_WebCap_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         RemoveHandler WebBrowser1.DocumentCompleted, AddressOf WebBrowser1_DocumentCompleted
         Me.Dispose()
     End Sub

@@ -74,7 +74,7 @@ Public Class Frm_WinCap
     '
     ' Load Event
     '------------------------------------------------------------------------
-    Private Sub MyWinCapture_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Frm_WinCap_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' CBool accepts the "True"/"False" text written by CStr in
         ' CB_TransHighlight_CheckedChanged; a missing key reads as "False".
         CB_TransHighlight.Checked = CBool(Frm_Main.INIRead(Application.StartupPath & "/Settings.ini", "ObjCap", "TransHighlight", "False"))
@@ -113,7 +113,7 @@ Public Class Frm_WinCap
     '
     ' Form Closing Event
     '-----------------------------------------------------------------------
-    Private Sub MyWinCapture_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Frm_WinCap_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Shows the main form again if CB_Hide hid it.
         If Not Frm_Main.Visible = True Then
@@ -125,7 +125,7 @@ Public Class Frm_WinCap
     '
     ' Form Close Event
     '-----------------------------------------------------------------------
-    Private Sub MyWinCapture_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Frm_WinCap_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         MyBase.Dispose()
 
