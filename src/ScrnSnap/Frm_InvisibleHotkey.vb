@@ -15,7 +15,6 @@ Public Class Frm_InvisibleHotkey
     End Sub
     <PermissionSetAttribute(SecurityAction.Demand, Name:="FullTrust")> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        Const WM_HOTKEY As Integer = &H312
         Select Case m.Msg
             Case WM_HOTKEY
                 Frm_Main.Hotkey_Press()

@@ -19,9 +19,9 @@ Module HotkeySettings
     Public Sub UseModifier(ByRef srcModifier As Integer, ByVal isALT As Boolean, ByVal isCTRL As Boolean, ByVal isSHIFT As Boolean)
 
         srcModifier = 0
-        If isALT = True Then srcModifier += 1
-        If isCTRL = True Then srcModifier += 2
-        If isSHIFT = True Then srcModifier += 4
+        If isALT = True Then srcModifier += HotkeyModifierFlags.MOD_ALT
+        If isCTRL = True Then srcModifier += HotkeyModifierFlags.MOD_CONTROL
+        If isSHIFT = True Then srcModifier += HotkeyModifierFlags.MOD_SHIFT
 
 
     End Sub
@@ -34,87 +34,87 @@ Module HotkeySettings
 
         Select Case Key
             Case "Prnt Scrn"
-                srcKey = 44
+                srcKey = HotkeyFlags.Key_SNAPSHOT
             Case "Insert"
-                srcKey = 45
+                srcKey = HotkeyFlags.Key_INSRT
             Case "Home"
-                srcKey = 36
+                srcKey = HotkeyFlags.Key_HOME
             Case "End"
-                srcKey = 35
+                srcKey = HotkeyFlags.Key_END
 
             Case "Num 0"
-                srcKey = 96
+                srcKey = HotkeyFlags.Key_Num0
             Case "Num 1"
-                srcKey = 97
+                srcKey = HotkeyFlags.Key_Num1
             Case "Num 2"
-                srcKey = 98
+                srcKey = HotkeyFlags.Key_Num2
             Case "Num 3"
-                srcKey = 99
+                srcKey = HotkeyFlags.Key_Num3
             Case "Num 4"
-                srcKey = 100
+                srcKey = HotkeyFlags.Key_Num4
             Case "Num 5"
-                srcKey = 101
+                srcKey = HotkeyFlags.Key_Num5
             Case "Num 6"
-                srcKey = 102
+                srcKey = HotkeyFlags.Key_Num6
             Case "Num 7"
-                srcKey = 103
+                srcKey = HotkeyFlags.Key_Num7
             Case "Num 8"
-                srcKey = 104
+                srcKey = HotkeyFlags.Key_Num8
             Case "Num 9"
-                srcKey = 105
+                srcKey = HotkeyFlags.Key_Num9
 
             Case "A"
-                srcKey = 65
+                srcKey = HotkeyFlags.Key_A
             Case "B"
-                srcKey = 66
+                srcKey = HotkeyFlags.Key_B
             Case "C"
-                srcKey = 67
+                srcKey = HotkeyFlags.Key_C
             Case "D"
-                srcKey = 68
+                srcKey = HotkeyFlags.Key_D
             Case "E"
-                srcKey = 69
+                srcKey = HotkeyFlags.Key_E
             Case "F"
-                srcKey = 70
+                srcKey = HotkeyFlags.Key_F
             Case "G"
-                srcKey = 71
+                srcKey = HotkeyFlags.Key_G
             Case "H"
-                srcKey = 72
+                srcKey = HotkeyFlags.Key_H
             Case "I"
-                srcKey = 73
+                srcKey = HotkeyFlags.Key_I
             Case "J"
-                srcKey = 74
+                srcKey = HotkeyFlags.Key_J
             Case "K"
-                srcKey = 75
+                srcKey = HotkeyFlags.Key_K
             Case "L"
-                srcKey = 76
+                srcKey = HotkeyFlags.Key_L
             Case "M"
-                srcKey = 77
+                srcKey = HotkeyFlags.Key_M
             Case "N"
-                srcKey = 78
+                srcKey = HotkeyFlags.Key_N
             Case "O"
-                srcKey = 79
+                srcKey = HotkeyFlags.Key_O
             Case "P"
-                srcKey = 80
+                srcKey = HotkeyFlags.Key_P
             Case "Q"
-                srcKey = 81
+                srcKey = HotkeyFlags.Key_Q
             Case "R"
-                srcKey = 82
+                srcKey = HotkeyFlags.Key_R
             Case "S"
-                srcKey = 83
+                srcKey = HotkeyFlags.Key_S
             Case "T"
-                srcKey = 84
+                srcKey = HotkeyFlags.Key_T
             Case "U"
-                srcKey = 85
+                srcKey = HotkeyFlags.Key_U
             Case "V"
-                srcKey = 86
+                srcKey = HotkeyFlags.Key_V
             Case "W"
-                srcKey = 87
+                srcKey = HotkeyFlags.Key_W
             Case "X"
-                srcKey = 88
+                srcKey = HotkeyFlags.Key_X
             Case "Y"
-                srcKey = 89
+                srcKey = HotkeyFlags.Key_Y
             Case "Z"
-                srcKey = 90
+                srcKey = HotkeyFlags.Key_Z
         End Select
 
     End Sub
