@@ -117,14 +117,13 @@ Partial Public Class Frm_Main
             Markdown = "[Imgur](" & System.Text.RegularExpressions.Regex.Match(readString, "<original_image>.*</original_image>").Value.Replace("</original_image>", "").Replace("<original_image>", "") & ")"
             DeleteURL = System.Text.RegularExpressions.Regex.Match(readString, "<delete_page>.*</delete_page>").Value.Replace("<delete_page>", "").Replace("</delete_page>", "")
             Dim Boolean_IsFileExists As Boolean = False
-            Dim FilePath As String = F_Path
-            If System.IO.File.Exists(FilePath) Then
+            If System.IO.File.Exists(F_Path) Then
                 Boolean_IsFileExists = True
             End If
             ' Appends when the log file exists and creates it otherwise. Each upload adds one line
             ' of the form "<full month name> dd, yyyy|direct link|delete link". The month name
             ' follows the current culture.
-            Using writer As New System.IO.StreamWriter(FilePath, Boolean_IsFileExists)
+            Using writer As New System.IO.StreamWriter(F_Path, Boolean_IsFileExists)
                 writer.WriteLine(DateTime.Now.ToString("MMMM dd, yyyy") & "|" & DirectURL & "|" & DeleteURL)
             End Using
 
@@ -277,11 +276,11 @@ Partial Public Class Frm_Main
     ''' caller owns the bitmap.
     ''' </summary>
     Private Function CaptureScreen(ByVal RegionRect As Rectangle) As Bitmap
-        Dim ScreenshotBiMap As New Bitmap(RegionRect.Width, RegionRect.Height)
-        Dim ScreenshotGraphics As Graphics = Graphics.FromImage(ScreenshotBiMap)
+        Dim ScreenshotBitmap As New Bitmap(RegionRect.Width, RegionRect.Height)
+        Dim ScreenshotGraphics As Graphics = Graphics.FromImage(ScreenshotBitmap)
         ScreenshotGraphics.CopyFromScreen(RegionRect.X, RegionRect.Y, 0, 0, RegionRect.Size, CopyPixelOperation.SourceCopy)
         ScreenshotGraphics.Dispose()
-        Return ScreenshotBiMap
+        Return ScreenshotBitmap
     End Function
 
     Private Sub MITEM_WorkingArea_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MITEM_WorkingArea.Click
@@ -425,13 +424,13 @@ Partial Public Class Frm_Main
         Else
             ' Reached only when already elevated. The checkbox state and the registration are
             ' toggled together, and the state is stored under the ImgurUpload section.
-            Dim ADMINPERMISSIONS As New ScrnSnap.FileAssociation
+            Dim ImgurContextMenu As New ScrnSnap.FileAssociation
             If MITEM_ToCntxtMnu.Checked = False Then
                 MITEM_ToCntxtMnu.Checked = True
-                ADMINPERMISSIONS.RegisterToType()
+                ImgurContextMenu.RegisterToType()
             Else
                 MITEM_ToCntxtMnu.Checked = False
-                ADMINPERMISSIONS.RemoveFromType()
+                ImgurContextMenu.RemoveFromType()
             End If
             INIWrite(App_Path() & ("/Settings.ini"), "ImgurUpload", "ImgurContextMenu", MITEM_ToCntxtMnu.Checked)
         End If

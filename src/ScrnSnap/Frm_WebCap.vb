@@ -69,7 +69,7 @@ Public Class Frm_WebCap
                 WebBrowser1.DrawToBitmap(WBImage, New Rectangle(0, 0, WBImage.Width, WBImage.Height))
                 If FolderExists(SavePath) Then
                 Else
-                    Dim FLDINFO As DirectoryInfo = Directory.CreateDirectory(SavePath)
+                    Directory.CreateDirectory(SavePath)
                 End If
                 Dim OverwriteCheck As Boolean = False
                 ' This path must match the one used in Save below. Otherwise the check and the

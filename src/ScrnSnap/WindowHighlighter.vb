@@ -18,15 +18,15 @@ Public Class WindowHighlighter
             myPen = New Pen(System.Drawing.Color.Red, 1)
         End If
         '####################################################
-        Dim desktopPtr As IntPtr = Win32.GetWindowDC(hWnd)
-        If desktopPtr <> IntPtr.Zero Then
-            Using g As Graphics = Graphics.FromHdc(desktopPtr)
+        Dim windowDC As IntPtr = Win32.GetWindowDC(hWnd)
+        If windowDC <> IntPtr.Zero Then
+            Using g As Graphics = Graphics.FromHdc(windowDC)
                 ' The size is reduced by one so the outline stays inside the window: an 800x600
                 ' window gets edges at 0..799 and 0..599.
-                g.DrawRectangle(myPen, 0, 0, windowRectangle.right - windowRectangle.left - CInt(Math.Truncate(1)), windowRectangle.bottom - windowRectangle.top - CInt(Math.Truncate(1)))
+                g.DrawRectangle(myPen, 0, 0, windowRectangle.right - windowRectangle.left - 1, windowRectangle.bottom - windowRectangle.top - 1)
             End Using
         End If
-        Win32.ReleaseDC(hWnd, desktopPtr)
+        Win32.ReleaseDC(hWnd, windowDC)
         myPen.Dispose()
     End Sub
 
