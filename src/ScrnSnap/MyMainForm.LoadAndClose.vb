@@ -13,7 +13,7 @@ Partial Public Class MyMainForm
     ''' Loads the saved options from the Startup section of the settings file. Each stored string is
     ''' converted implicitly to the control's type.
     ''' </summary>
-    Private Sub AuotoUpdate()
+    Private Sub LoadStartupOptions()
 
         Try
 
@@ -179,8 +179,8 @@ Partial Public Class MyMainForm
             InvisibleHotkey.hotkey_unload()
             InvisibleHotkey.Hotkey_Load()
         End If
-        AuotoUpdate()    'update the setup values
-        ' These settings come from AuotoUpdate, so they must be applied after it runs.
+        LoadStartupOptions()    'update the setup values
+        ' These settings come from LoadStartupOptions, so they must be applied after it runs.
         If Me.chkMinAfterSnap.Checked = True Then
 
             Me.WindowState = FormWindowState.Minimized
