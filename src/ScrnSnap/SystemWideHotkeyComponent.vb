@@ -142,13 +142,13 @@ Namespace ScrnSnap
             If _hotkeyOwnerID = 0 Then
                 ' The atom value doubles as the hotkey ID handed to the listener.
                 _hotkeyOwnerID = _CreateUniqueID()
-                Dim mousepositionManualEvent As ManualResetEvent
+                Dim hotkeySignal As ManualResetEvent
                 ' Starts unsignalled and is handed to the listener; signalling it is what wakes
                 ' HotkeyWaitCallback.
-                mousepositionManualEvent = New ManualResetEvent(False)
+                hotkeySignal = New ManualResetEvent(False)
                 ' executeOnlyOnce is True, so each callback must register the next wait itself.
-                _hotkeyListenerThreadHandle = ThreadPool.RegisterWaitForSingleObject(mousepositionManualEvent, AddressOf HotkeyWaitCallback, mousepositionManualEvent, Timeout.Infinite, True)
-                SystemHotkey = New GlobalHotkeyListener(_hotkeyOwnerID, _modifierKey.ModifierFlags, CInt(_hotkeyCombination), mousepositionManualEvent)
+                _hotkeyListenerThreadHandle = ThreadPool.RegisterWaitForSingleObject(hotkeySignal, AddressOf HotkeyWaitCallback, hotkeySignal, Timeout.Infinite, True)
+                SystemHotkey = New GlobalHotkeyListener(_hotkeyOwnerID, _modifierKey.ModifierFlags, CInt(_hotkeyCombination), hotkeySignal)
             End If
         End Sub
 
@@ -180,10 +180,10 @@ Namespace ScrnSnap
         Public Sub HotkeyWaitCallback(ByVal state As Object, ByVal timedOut As Boolean)
             ' Once disposed, no further wait is registered.
             If _hotkeyOwnerID = 0 Then Exit Sub
-            Dim mousepositionManualEvent As ManualResetEvent = state
+            Dim hotkeySignal As ManualResetEvent = state
             ' A manual-reset event stays signalled until reset, so without this later waits would
             ' keep completing at once. It is reset before the next wait is registered.
-            mousepositionManualEvent.Reset()
+            hotkeySignal.Reset()
             '/ What we essentially have here is a hook into the Win32 API 'System Keyboard Event Loop'
             _hotkeyListenerThreadHandle = System.Threading.ThreadPool.RegisterWaitForSingleObject(state,
                 New System.Threading.WaitOrTimerCallback(AddressOf HotkeyWaitCallback),
