@@ -48,15 +48,15 @@ Public Class MyWebcapture
         While True
             Dim destbmp As Bitmap = Nothing
             Try
-                Dim hzt, wbt As Integer
+                Dim pageHeight, pageWidth As Integer
                 ' The browser is resized to the page's full scroll size so DrawToBitmap captures
                 ' the whole page, not only the visible part.
-                hzt = WebBrowser1.Document.Body.ScrollRectangle.Height
-                wbt = WebBrowser1.Document.Body.ScrollRectangle.Width
-                WebBrowser1.Size = New System.Drawing.Size(wbt, hzt)
+                pageHeight = WebBrowser1.Document.Body.ScrollRectangle.Height
+                pageWidth = WebBrowser1.Document.Body.ScrollRectangle.Width
+                WebBrowser1.Size = New System.Drawing.Size(pageWidth, pageHeight)
                 ' A zero width or height, as from an empty body, makes the Bitmap constructor
                 ' throw. The Catch below then marks the capture as failed.
-                destbmp = New Bitmap(wbt, hzt)
+                destbmp = New Bitmap(pageWidth, pageHeight)
                 WebBrowser1.DrawToBitmap(destbmp, New Rectangle(0, 0, destbmp.Width, destbmp.Height))
 
                 Dim e As System.Collections.IEnumerator = arrayGuidlines.GetEnumerator
@@ -92,8 +92,8 @@ Public Class MyWebcapture
                             Else
                                 ' Answering No skips the save but still counts as a successful
                                 ' capture below.
-                                Dim rfr As MsgBoxResult = MsgBox("Filename """ & MyMainForm.textFilename.Text & """ already exists." & vbNewLine & "Overwrite?", MsgBoxStyle.YesNo)
-                                If rfr = MsgBoxResult.Yes Then
+                                Dim overwriteAnswer As MsgBoxResult = MsgBox("Filename """ & MyMainForm.textFilename.Text & """ already exists." & vbNewLine & "Overwrite?", MsgBoxStyle.YesNo)
+                                If overwriteAnswer = MsgBoxResult.Yes Then
                                     existsAndDoSave = True
                                 End If
                             End If
