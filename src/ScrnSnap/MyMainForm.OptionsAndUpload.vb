@@ -326,7 +326,7 @@ Partial Public Class MyMainForm
 		strError = "MRU Error" & vbCrLf
 		strError += mruException.ErrorType.ToString + vbCrLf
 		strError += "MruError Message: " + mruException.message + vbCrLf
-		strError += "MruError InnerException: " + CStr(mruException.innerException)
+		strError += "MruError InnerException: " + mruException.innerException
 		MsgBox(strError, MsgBoxStyle.Critical, "MRU Error Caught")
 	End Sub
 	
