@@ -330,10 +330,8 @@ Namespace ScrnSnap.BrariLio
             'adjust btn location due to width change
             _btnOpen.Left = _frm.Width - _btnOpen.Width - 25
 
-            Dim s2 As Size
-            s2 = New Size(_frm.Width, _frm.Height)
             ' The dialog cannot be shrunk below its computed size.
-            _frm.MinimumSize = s2
+            _frm.MinimumSize = New Size(_frm.Width, _frm.Height)
 
 
             _frm.ShowDialog(m_owner)
