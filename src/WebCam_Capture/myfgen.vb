@@ -9,9 +9,6 @@ Namespace WebCam_Capture
 ''' </summary>
 Public Class myFgen
 
-    'number of superimposed frequency
-    Const SuperimposedFreq As Integer = 101
-
     'current channel range
     Private Const minRange As Integer = 1
 
@@ -47,7 +44,7 @@ Public Class myFgen
         Else
             Dim err As Integer
 
-            myfgn.ConfigureOutputMode(SuperimposedFreq)
+            myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
             err = myfgn.CreateFreqList(minRange, f.Length, f, d, freqListHandle)
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
         End If
@@ -63,7 +60,7 @@ Public Class myFgen
         Else
             Dim err As Integer
 
-            myfgn.ConfigureOutputMode(SuperimposedFreq)
+            myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
             err = myfgn.CreateFreqList(minRange, freq_lis.Length, freq_lis, duration, freqListHandle)
 
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
