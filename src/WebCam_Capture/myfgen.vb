@@ -9,9 +9,6 @@ Namespace WebCam_Capture
 ''' </summary>
 Public Class myFgen
 
-    'current channel range
-    Private Const minRange As Integer = 1
-
     'current channel
     Private Const startChaString As String = "0"
     Private Const endChaString As String = "1"
@@ -45,7 +42,7 @@ Public Class myFgen
             Dim err As Integer
 
             myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
-            err = myfgn.CreateFreqList(minRange, f.Length, f, d, freqListHandle)
+            err = myfgn.CreateFreqList(niFgenConstants.WfmSine, f.Length, f, d, freqListHandle)
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
         End If
 
@@ -61,7 +58,7 @@ Public Class myFgen
             Dim err As Integer
 
             myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
-            err = myfgn.CreateFreqList(minRange, freq_lis.Length, freq_lis, duration, freqListHandle)
+            err = myfgn.CreateFreqList(niFgenConstants.WfmSine, freq_lis.Length, freq_lis, duration, freqListHandle)
 
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
 
