@@ -28,7 +28,7 @@ Public Class Oscilloscope
     ''' One analyzer instance is used for correlation, thickness, correlation value, sonic speed and
     ''' probe delay.
     ''' </summary>
-    Dim scp_c_1y as new WaveFormAnalyzer()
+    Dim analyzer as new WaveFormAnalyzer()
     
     Const PRim_StandardSpeed As Double = 1.00
 
@@ -128,8 +128,8 @@ Public Class Oscilloscope
 
       ' The analyzer gets the same rate as the hardware, so a sample index maps to time
       ' consistently. At 20 MHz one sample is 50 ns.
-      scp_c_1y.Sampling_Rate = sampling_rate
-      scp_c_1y.Samples = ActiveSamples
+      analyzer.Sampling_Rate = sampling_rate
+      analyzer.Samples = ActiveSamples
     End Sub
 
     ''' <summary>
@@ -324,8 +324,8 @@ Public Class Oscilloscope
       
       Dim ref_point As Integer = 0
       
-      scp_c_1y.calCorrelation( channel_Ref_HD, channel_Main_HD, Result_ToF, ActiveSamples )
-      scp_c_1y.calThick( Result_ToF, CorrThreshold, ref_point )
+      analyzer.calCorrelation( channel_Ref_HD, channel_Main_HD, Result_ToF, ActiveSamples )
+      analyzer.calThick( Result_ToF, CorrThreshold, ref_point )
                   
       ' メモリ目盛り
       For y_scale As Integer = 0 To drawHeight - 1 Step MAX_GraphHeight
@@ -454,7 +454,7 @@ Public Class Oscilloscope
     ''' <returns>厚さ</returns>
     Public Function getThick() As Double
       ' Recomputed from the last tick's Result_ToF, which is Nothing before the first tick.
-      Return scp_c_1y.calThick( Result_ToF, CorrThreshold )
+      Return analyzer.calThick( Result_ToF, CorrThreshold )
     End Function
 
     ''' <summary>
@@ -462,7 +462,7 @@ Public Class Oscilloscope
     ''' </summary>
     ''' <returns>相関値</returns>
     Public Function getCorr() As Integer
-      Return scp_c_1y.getCorr( Result_ToF, CorrThreshold )
+      Return analyzer.getCorr( Result_ToF, CorrThreshold )
     End Function
 
     ''' <summary>
@@ -470,7 +470,7 @@ Public Class Oscilloscope
     ''' </summary>
     ''' <param name="SonicSpd">初期音速[millm/generate]</param>
     Public Sub setSonicSpd(ByVal SonicSpd As Double)
-      scp_c_1y.Sonic_Speed = SonicSpd
+      analyzer.Sonic_Speed = SonicSpd
     End Sub
 
     ''' <summary>
@@ -478,7 +478,7 @@ Public Class Oscilloscope
     ''' </summary>
     ''' <returns>初期値[millim/generate]</returns>
     Public Function getSonicSpd() As Double
-      Return scp_c_1y.Sonic_Speed
+      Return analyzer.Sonic_Speed
     End Function
     
       ''' <summary>
@@ -486,7 +486,7 @@ Public Class Oscilloscope
     ''' </summary>
     ''' <returns>ProbeDelay[sample]</returns>
     Public Function getProbeDelay() As Double
-      Return scp_c_1y.Probe_Delay_Time
+      Return analyzer.Probe_Delay_Time
     End Function
     
 End Class
