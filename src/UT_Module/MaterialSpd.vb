@@ -69,7 +69,7 @@ Public Class MaterialSpd
     ''' 引数の文字から音速テーブルを検索し、その音速を返す
     ''' </summary>
     ''' <param name="mat_name">音速を知りたい材料の名前</param>
-    ''' <returns>音速[millim/generate]</returns>
+    ''' <returns>音速[m/s]</returns>
     Public Function getSpeed(ByVal mat_name As String) As Double
         Dim i As Integer
 

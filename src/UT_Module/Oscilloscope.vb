@@ -468,7 +468,7 @@ Public Class Oscilloscope
     ''' <summary>
     ''' Probeの初期音速を設定
     ''' </summary>
-    ''' <param name="SonicSpd">初期音速[millm/generate]</param>
+    ''' <param name="SonicSpd">初期音速[m/s]</param>
     Public Sub setSonicSpd(ByVal SonicSpd As Double)
       analyzer.Sonic_Speed = SonicSpd
     End Sub
@@ -476,7 +476,7 @@ Public Class Oscilloscope
     ''' <summary>
     ''' Probeの初期音速を取得
     ''' </summary>
-    ''' <returns>初期値[millim/generate]</returns>
+    ''' <returns>初期値[m/s]</returns>
     Public Function getSonicSpd() As Double
       Return analyzer.Sonic_Speed
     End Function
