@@ -196,7 +196,7 @@ Public Class OutputWindow
                 sb = New SolidBrush(getColor(num, cmap))
                 ' A bar is up to 50 stacked 1 px layers; a zero cell still gets one layer so its
                 ' tile shows.
-                num = CType(Fix(CType(num / 255, Double) * 50), Integer)
+                num = CType(Fix(num / 255 * 50), Integer)
                 If num = 0 Then num = 1
                 For j As Integer = 0 To num - 1
                     ' Row numbers are drawn once per row beside the first column, and column
@@ -279,7 +279,7 @@ Public Class OutputWindow
 
                 num = zeromap(i \ 13, k - 1)
                 sb = New SolidBrush(getColor(num, cmap))
-                num = CType(Fix(CType(num / 255, Double) * 50), Integer)
+                num = CType(Fix(num / 255 * 50), Integer)
                 ' pt.X is the 1-based row and pt.Y the 1-based column, so Point(-1, -1) never
                 ' matches. Without top the whole bar is drawn in the inverted colour.
                 If (pt.X = k AndAlso pt.Y = (i \ 13) + 1 AndAlso pt.X >= 0 AndAlso pt.Y >= 0 AndAlso Not top) Then
