@@ -58,7 +58,7 @@ Module LibraryExample
             g.FillRectangle(Brushes.Red, 150, 100, 12, 12)
         End Using
         Dim probe = ImageProcessing.findProbe(picture, 200, 50, 50, "pnn")
-        Console.WriteLine("Probe marker: centre {0}, {1} pixels", probe, ImageProcessing.RegionPixelCount(New Bitmap(picture), probe.X, probe.Y, 30))
+        Console.WriteLine("Probe marker: centre {0}, {1} pixels", probe, ImageProcessing.RegionPixelCount(picture, probe.X, probe.Y, 30))
 
         ' Counts the probe's grid cell over eight frames as it moves right, then shades the cells
         ' counted more than four times on a quarter-size picture.
