@@ -9,12 +9,6 @@ Namespace WebCam_Capture
 ''' </summary>
 Public Class myFgen
 
-    'number of superimposed frequency
-    Const SuperimposedFreq As Integer = 101
-
-    'current channel range
-    Private Const minRange As Integer = 1
-
     'current channel
     Private Const startChaString As String = "0"
     Private Const endChaString As String = "1"
@@ -47,8 +41,8 @@ Public Class myFgen
         Else
             Dim err As Integer
 
-            myfgn.ConfigureOutputMode(SuperimposedFreq)
-            err = myfgn.CreateFreqList(minRange, f.Length, f, d, freqListHandle)
+            myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
+            err = myfgn.CreateFreqList(niFgenConstants.WfmSine, f.Length, f, d, freqListHandle)
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
         End If
 
@@ -63,8 +57,8 @@ Public Class myFgen
         Else
             Dim err As Integer
 
-            myfgn.ConfigureOutputMode(SuperimposedFreq)
-            err = myfgn.CreateFreqList(minRange, freq_lis.Length, freq_lis, duration, freqListHandle)
+            myfgn.ConfigureOutputMode(niFgenConstants.OutputFreqList)
+            err = myfgn.CreateFreqList(niFgenConstants.WfmSine, freq_lis.Length, freq_lis, duration, freqListHandle)
 
             err = myfgn.ConfigureFreqList(channel, freqListHandle, amp, offset, phase)
 
